@@ -1,0 +1,12 @@
+#!/usr/bin/env bash
+# Builds everything, starts PostgreSQL, the SQL Server stand-in and the PDF printer when they are not
+# running, loads db/, runs the tests under Xvfb, and stops what it started.
+set -uo pipefail
+cd "$(dirname "$0")"
+./build.sh || exit 1
+source ./services.sh
+services_up || exit 1
+trap services_down EXIT
+export MONO_IOMAP=all
+cd tests/bin/Debug
+xvfb-run -a -s "-screen 0 1400x1000x24" mono xunit.console.exe Peace.Tests.dll -noappdomain -parallel none "$@"
