@@ -6,5 +6,5 @@ cd "$(dirname "$0")"
 [ -f src/bin/Debug/Peace.exe ] || ./build.sh || exit 1
 source ./services.sh
 services_up || exit 1
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=ko_KR.UTF-8
 exec mono src/bin/Debug/Peace.exe "SER=127.0.0.1,${PEACE_PORT:-14330}" DBS=JWDB_VIET IDS=sa PWS=sa NAM=TESTER SAN=TEST01 "$@"
