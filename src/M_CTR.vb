@@ -51,6 +51,10 @@ Module M_CTR
         YesNo
         RetryCancel
         CustomButton
+        '-- 확인 버튼 하나의 안내 메시지 (OKOnly와 같음)
+        MB_OK = OKOnly
+        INFO = OKOnly
+        MSG_INFO_OK = OKOnly
     End Enum
 
     Public cEnabledColor As Color = Color.White

@@ -8,8 +8,12 @@ Module M_L_VAR
     ''' </summary>
     Public Const cPATH_RPT As String = ".\RPT\" '-- REPORT PATH
 
-    '-- 이미지 파일 경로
-    Public Const cNET_IMAGE_PATH As String = "\\192.168.2.3\Image\DESIGN\"
+    '-- 이미지 파일 경로 (app.config 설정 NET_IMAGE_PATH)
+    Public ReadOnly Property cNET_IMAGE_PATH As String
+        Get
+            Return My.Settings.NET_IMAGE_PATH
+        End Get
+    End Property
     '-- EDI out 경로
     Public Const cPATH_EDI_QUEUE_IN As String = "C:\Program Files\PeaceEDI\EDIRoot\Queue\IN\"
 

@@ -31,7 +31,7 @@ Public Class P_PACKING_LIST : Inherits Peace.B_PFP1
     Dim xBARCODE As String = ""
     Dim RGCD_VALUE(13) As Integer
     Dim codRGCD() As String = {""}
-    Private Const NET_IMAGE_PATH As String = "\\192.168.2.3\Image\DESIGN\"
+    Private ReadOnly NET_IMAGE_PATH As String = M_L_VAR.cNET_IMAGE_PATH
     ''' <summary>
     ''' xREPORT_NAME must be set before FORM_INIT, which opens the template named after it; the
     ''' print settings later look up the same name. FORM_INIT also fills Param_Arr, so it has to run
@@ -380,16 +380,14 @@ Public Class P_PACKING_LIST : Inherits Peace.B_PFP1
                     .CellPadding.Right = 0
                     .CellPadding.Top = 0
                 End With
-                ' The image is shown only when the .jpg file exists. The .jpeg file is checked
-                ' only inside that branch, and when both exist it replaces the .jpg picture.
+                ' The .jpg file is used when it exists, otherwise the .jpeg file.
                 ' Image.FromFile keeps each file open for as long as the image lives.
                 If System.IO.File.Exists(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")) & "\" & Trim(Data_Row1.Item("IMG_NO")) & ".jpg") = True Then
-                    Dim CHMOK_IMG As Image = Image.FromFile(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")) & "\" & Trim(Data_Row1.Item("IMG_NO")) & ".jpg")
+                    Dim CHMOK_IMG As Image = Image.FromFile(IO.Path.Combine(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")), Trim(Data_Row1.Item("IMG_NO")) & ".jpg"))
                     vS1.ActiveSheet.Cells(12, 6).Value = CHMOK_IMG
-                    If System.IO.File.Exists(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")) & "\" & Trim(Data_Row1.Item("IMG_NO")) & ".jpeg") = True Then
-                        CHMOK_IMG = Image.FromFile(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")) & "\" & Trim(Data_Row1.Item("IMG_NO")) & ".jpeg")
-                        vS1.ActiveSheet.Cells(12, 6).Value = CHMOK_IMG
-                    End If
+                ElseIf System.IO.File.Exists(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")) & "\" & Trim(Data_Row1.Item("IMG_NO")) & ".jpeg") = True Then
+                    Dim CHMOK_IMG As Image = Image.FromFile(IO.Path.Combine(NET_IMAGE_PATH & Trim(Data_Row1.Item("K7164_SCRNO")), Trim(Data_Row1.Item("IMG_NO")) & ".jpeg"))
+                    vS1.ActiveSheet.Cells(12, 6).Value = CHMOK_IMG
                 End If
             End If
             vS1.ResumeLayout(True)
@@ -630,7 +628,7 @@ Public Class P_PACKING_LIST : Inherits Peace.B_PFP1
                 .Centering = T_REPORT.D_REPORT.CENTERING                   '가운데맞춤        0: 사용않함 1:전체 2:가로 (3: 세로)
                 ' The footer's /g"0" draws the first entry of Images, so logo.jpg has to stay at
                 ' index 0. A missing logo file throws, and then no settings are applied.
-                .Images = New System.Drawing.Image() {System.Drawing.Image.FromFile(Application.StartupPath & "\logo.jpg")}
+                .Images = New System.Drawing.Image() {System.Drawing.Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
 
                 ' The date comes from Pub.DAT through STR2DATE_KOR. If Pub.DAT is not eight
                 ' characters after stripping, only the logo is printed.

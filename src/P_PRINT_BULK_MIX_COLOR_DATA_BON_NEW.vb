@@ -279,18 +279,18 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
                         .CellPadding.Top = 0
                     End With
 
-                    Dim P_FILE As String = "\\192.168.2.3\Image\DESIGN\" & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPG"
+                    Dim P_FILE As String = cNET_IMAGE_PATH & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPG"
                     ' The .JPG file is tried first, then .JPEG. If neither exists, the picture
                     ' cell at row 7, column 15 stays empty.
                     If System.IO.File.Exists(P_FILE) = True Then
-                        P_FILE = "\\192.168.2.3\Image\DESIGN\" & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPG"
+                        P_FILE = IO.Path.Combine(cNET_IMAGE_PATH & Trim(ROW("DESIGN_NO")), Trim(ROW("DESIGN_NO")) & ".JPG")
                         Dim Sketch2 As System.Drawing.Image
                         Sketch2 = System.Drawing.Image.FromFile(P_FILE)
                         vS1.ActiveSheet.Cells(7, 15).Value = Sketch2
                     Else
-                        P_FILE = "\\192.168.2.3\Image\DESIGN\" & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPEG"
+                        P_FILE = cNET_IMAGE_PATH & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPEG"
                         If System.IO.File.Exists(P_FILE) = True Then
-                            P_FILE = "\\192.168.2.3\Image\DESIGN\" & Trim(ROW("DESIGN_NO")) & "\" & Trim(ROW("DESIGN_NO")) & ".JPEG"
+                            P_FILE = IO.Path.Combine(cNET_IMAGE_PATH & Trim(ROW("DESIGN_NO")), Trim(ROW("DESIGN_NO")) & ".JPEG")
                             Dim Sketch2 As System.Drawing.Image
                             Sketch2 = System.Drawing.Image.FromFile(P_FILE)
                             vS1.ActiveSheet.Cells(7, 15).Value = Sketch2
@@ -956,7 +956,7 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
                 .Margin.Left = 18
                 ' Image.FromFile throws if logo.jpg is missing from the startup folder. The catch
                 ' below has no message, so the sheet's PrintInfo is then left unchanged.
-                .Images = New Image() {Image.FromFile(Application.StartupPath & "\logo.jpg")}
+                .Images = New Image() {Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
                 ' This later assignment overrides the False set above, so the print dialog is
                 ' shown.
                 .ShowPrintDialog = True

@@ -40,7 +40,7 @@ Public Class P_PRINT_JEDO_JISI
     Dim codRGCD() As String = {""}
     '----------------------------------------------------
     ' 전산외주 프린터 설정 NETWORK PATH (TEST는 별도 설정 해야함!!!!!!)
-    Private Const NET_IMAGE_PATH As String = "\\192.168.2.3\Image\DESIGN\"
+    Private ReadOnly NET_IMAGE_PATH As String = M_L_VAR.cNET_IMAGE_PATH
 
     Private Sub P_PRINT_JEDO_JISI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         xREPORT_NAME = "F_PRINT_JEDO_JISI"
@@ -403,10 +403,10 @@ Public Class P_PRINT_JEDO_JISI
                 '네트워크 경로 사용
                 If IO.File.Exists(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")) & "\" & Trim(DR01("IMG_NO")) & ".jpg") = True Then
                     ' Image.FromFile keeps the file open for as long as the Image lives.
-                    Dim PIC As Image = Image.FromFile(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")) & "\" & Trim(DR01("IMG_NO")) & ".jpg")
+                    Dim PIC As Image = Image.FromFile(IO.Path.Combine(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")), Trim(DR01("IMG_NO")) & ".jpg"))
                     vS1.ActiveSheet.Cells(12, 6).Value = PIC
                 ElseIf IO.File.Exists(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")) & "\" & Trim(DR01("IMG_NO")) & ".jpeg") = True Then
-                    Dim PIC As Image = Image.FromFile(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")) & "\" & Trim(DR01("IMG_NO")) & ".jpeg")
+                    Dim PIC As Image = Image.FromFile(IO.Path.Combine(NET_IMAGE_PATH & Trim(DR01("K7164_SCRNO")), Trim(DR01("IMG_NO")) & ".jpeg"))
                     vS1.ActiveSheet.Cells(12, 6).Value = PIC
                 End If
             End If
@@ -640,7 +640,7 @@ Public Class P_PRINT_JEDO_JISI
                 .Centering = T_REPORT.D_REPORT.CENTERING
                 ' logo.jpg must exist in the startup folder. If it is missing, FromFile throws and
                 ' the empty Catch skips the rest of the setup.
-                .Images = {Drawing.Image.FromFile(System.Windows.Forms.Application.StartupPath & "\logo.jpg")}
+                .Images = {Drawing.Image.FromFile(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "logo.jpg"))}
                 ' /c centers the Korean run date; /r with /g"0" puts Images(0), the logo, at the
                 ' right.
                 .Footer = "/c " & STR2DATE_KOR(M_L_VAR.Pub.DAT) & _

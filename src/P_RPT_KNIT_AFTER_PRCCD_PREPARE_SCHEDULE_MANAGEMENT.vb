@@ -63,7 +63,7 @@ Public Class P_RPT_KNIT_AFTER_PRCCD_PREPARE_SCHEDULE_MANAGEMENT
                     ' Image.FromFile throws if SIGN.PNG is not in the startup folder, and that
                     ' ends FORM_INIT before the font step.
                     CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = _
-                    New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+                    New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
                     CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = _
                     FarPoint.Win.RenderStyle.Stretch
 

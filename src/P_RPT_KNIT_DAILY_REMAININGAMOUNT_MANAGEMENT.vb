@@ -80,7 +80,7 @@ Public Class P_RPT_KNIT_DAILY_REMAININGAMOUNT_MANAGEMENT
         ' startup folder, because Image.FromFile throws if it is missing and nothing here catches
         ' that.
         If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = False Then
-            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(System.Drawing.Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(System.Drawing.Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
         ' LEFT_HEADER_SET later sets rows 0 to 12 of this column to size 6, which replaces this

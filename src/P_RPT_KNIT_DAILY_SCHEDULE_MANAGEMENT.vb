@@ -76,7 +76,7 @@ Public Class P_RPT_KNIT_DAILY_SCHEDULE_MANAGEMENT
                 ' does, SIGN.PNG must be in the startup folder, since Image.FromFile throws
                 ' otherwise.
                 If Not IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) Then
-                    CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+                    CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
                     CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
                 End If
                 vS1.Sheets.Item(vS1.ActiveSheetIndex).Cells(0, 0, 10, 0).Font = New Font("굴림", 4.5)

@@ -80,7 +80,7 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
         ' When the template has this shape, SIGN.PNG must exist in the startup folder. FORM_INIT
         ' has no Try, so a missing file fails the load.
         If Not IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) Then
-            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
 
@@ -328,7 +328,7 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
 
                     '이미지행에 이미지를 입력한다.
                     vS1.Sheets(vS1.ActiveSheetIndex).Cells(pROW + i, 0).CellType = img9
-                    Dim bb As Image = Image.FromFile(Application.StartupPath & FILENAME)
+                    Dim bb As Image = Image.FromFile((Application.StartupPath & FILENAME).Replace("\"c, IO.Path.DirectorySeparatorChar))
 
                     vS1.ActiveSheet.Cells(pROW + i, 0).Value = bb
                 End If

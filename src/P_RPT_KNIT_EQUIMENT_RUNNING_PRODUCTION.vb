@@ -96,7 +96,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION
         ' The signature shape is optional in the template. When it is present, SIGN.PNG must exist
         ' in the startup folder, or Image.FromFile throws during Load.
         If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = False Then
-            CType(vS1.ActiveSheet.GetShape("rectangle1"), ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(System.Drawing.Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            CType(vS1.ActiveSheet.GetShape("rectangle1"), ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(System.Drawing.Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             CType(vS1.ActiveSheet.GetShape("rectangle1"), ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
 

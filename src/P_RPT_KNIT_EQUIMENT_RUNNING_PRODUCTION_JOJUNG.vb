@@ -69,7 +69,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
             ' Image.FromFile throws if SIGN.PNG is not in the startup folder.
             If Not IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) Then
                 CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = _
-                New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+                New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
                 CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = RenderStyle.Stretch
             End If
             ' Rows 0-10 of column 0 get a small font for the template's top area.

@@ -4,7 +4,6 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
-Imports System.String
 
 Public Class P_RPT_KNIT_EQUIMENT_STOP_REASON
     Dim Dsu01 As Integer
@@ -60,7 +59,7 @@ Public Class P_RPT_KNIT_EQUIMENT_STOP_REASON
             If Not IsNothing(.GetShape("rectangle1")) Then
                 ' Image.FromFile throws if SIGN.PNG is absent, and nothing in FORM_INIT catches
                 ' it.
-                CType(.GetShape("rectangle1"), ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath + "\SIGN.PNG"))
+                CType(.GetShape("rectangle1"), ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
                 CType(.GetShape("rectangle1"), ElementWindowless).BackgroundImage.Style = RenderStyle.Stretch
             End If
         End With

@@ -82,7 +82,7 @@ Public Class P_RPT_KNIT_RUNNING_GOAL
         ' The signature shape is optional in the template. If it exists, SIGN.PNG must sit in the
         ' startup folder, or Image.FromFile throws and Load stops, since FORM_INIT has no Try.
         If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = False Then
-            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
 

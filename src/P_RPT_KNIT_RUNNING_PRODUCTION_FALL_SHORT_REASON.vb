@@ -92,7 +92,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
         ' When the template has a "rectangle1" shape, SIGN.PNG must be in the startup folder,
         ' since Image.FromFile throws if the file is missing.
         If Not IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) Then
-            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\" & "SIGN.PNG"))
+            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
 

@@ -60,7 +60,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
         ' The shape is optional in the template. When it exists, SIGN.PNG must be present in the
         ' startup folder, or Image.FromFile throws out of the form load.
         If Not IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) Then
-            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = CType(1, FarPoint.Win.RenderStyle)
         End If
 

@@ -68,7 +68,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
             xARR_DESC = ""
 
             ' RPARAMETER is split on "^"; both searches pass the first six parts to the procedure.
-            Call Parameter(RPARAMETER)
+            Call Parameter(Pub.RPARAMETER)
             vS1.Visible = True
 
             '콤보체크 리스트 부분

@@ -73,8 +73,8 @@ Public Module Harness
         Dim Ready As New ManualResetEvent(False)
         Dim T As New Thread(Sub()
                                 Ui = New Form With {.ShowInTaskbar = False}
-                                Ui.CreateControl()
-                                Dim Tick As New Timer With {.Interval = 150}
+                                Dim Handle = Ui.Handle
+                                Dim Tick As New Windows.Forms.Timer With {.Interval = 150}
                                 AddHandler Tick.Tick, AddressOf AnswerDialogs
                                 Tick.Start()
                                 Ready.Set()
@@ -109,7 +109,7 @@ Public Module Harness
         Return S
     End Function
 
-    Private Function Buttons(ByVal C As Control) As IEnumerable(Of ButtonBase)
-        Return C.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is ButtonBase, {DirectCast(x, ButtonBase)}, Buttons(x)))
+    Private Function Buttons(ByVal C As Control) As IEnumerable(Of Button)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is Button, {DirectCast(x, Button)}, Buttons(x)))
     End Function
 End Module

@@ -26,7 +26,7 @@ Namespace My
         End Sub
 
         Friend Shared Function START_FORM(ByVal Args As IEnumerable(Of String), ByRef Pipe As C_Pipe) As Form
-            Dim P As Object = Pub
+            Dim P As ValueType = Pub
             For Each Arg As String In Args
                 Dim F = GetType(T01).GetField(Split(Arg, "=", 2)(0))
                 If F IsNot Nothing And Arg.Contains("=") Then F.SetValue(P, Split(Arg, "=", 2)(1))

@@ -52,6 +52,15 @@ Namespace My
                 Return CType(Me("Setting"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("\\192.168.2.3\Image\DESIGN\")>  _
+        Public ReadOnly Property NET_IMAGE_PATH() As String
+            Get
+                Return CType(Me("NET_IMAGE_PATH"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -1,0 +1,234 @@
+-- Print screens: dyeing shipping instruction (P_OUTPUT_DIRECTION) and the fabric test reports (P_TEST_REPORT:
+-- 1 knitting, 2 dyeing, 3 printing). Tables hold no rows: whoever prints inserts them.
+
+-- Shipping instruction lines of the dyeing sales departments.
+CREATE TABLE IF NOT EXISTS DYE_OUT_DIRECTION (
+    OUT_DATE    TEXT,            -- base date yyyyMMdd
+    BSEL        TEXT,            -- 1 본작업, 2 샘플, 3 반품
+    PART        TEXT,            -- sales department 001-004
+    TEAM        TEXT,            -- sales team 001, 002
+    BUYER       TEXT,
+    STNO        TEXT,
+    ODNO        TEXT,
+    FNAME       TEXT,
+    CNAME       TEXT,
+    LOTNO       TEXT,
+    DEST        TEXT,
+    SHIP_METHOD TEXT,
+    USELNAME    TEXT,            -- 용도
+    ETA         TEXT,
+    ROLL_QTY    INTEGER,
+    YDS         NUMERIC(12, 2),
+    KG          NUMERIC(12, 2),
+    UNIT_PRICE  NUMERIC(12, 2),
+    REMK        TEXT
+);
+
+-- The lines of base date @P0; @P1 buyer, @P2 kind, @P3 style, @P4 order, @P5 use, @P6 department, @P7 team and
+-- @P8 shipping method narrow them when given.
+DROP FUNCTION IF EXISTS DYE_OUT_DIRECTION_SEL(TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT);
+CREATE FUNCTION DYE_OUT_DIRECTION_SEL(P_DATE TEXT, P_BUYER TEXT, P_BSEL TEXT, P_STNO TEXT, P_ODNO TEXT,
+                                      P_USEL TEXT, P_PART TEXT, P_TEAM TEXT, P_SHIP TEXT)
+RETURNS SETOF DYE_OUT_DIRECTION
+LANGUAGE sql AS $$
+    SELECT * FROM DYE_OUT_DIRECTION D
+     WHERE D.OUT_DATE = P_DATE
+       AND (COALESCE(P_BUYER, '') = '' OR D.BUYER = P_BUYER)
+       AND (COALESCE(P_BSEL, '') = '' OR D.BSEL = P_BSEL)
+       AND (COALESCE(P_STNO, '') = '' OR D.STNO = P_STNO)
+       AND (COALESCE(P_ODNO, '') = '' OR D.ODNO = P_ODNO)
+       AND (COALESCE(P_USEL, '') = '' OR D.USELNAME = P_USEL)
+       AND (COALESCE(P_PART, '') = '' OR D.PART = P_PART)
+       AND (COALESCE(P_TEAM, '') = '' OR D.TEAM = P_TEAM)
+       AND (COALESCE(P_SHIP, '') = '' OR D.SHIP_METHOD = P_SHIP)
+$$;
+
+-- Three result tables: the lines (read by position, columns 13-17 numeric, AMT = YDS x UNIT_PRICE), the kinds
+-- (BSEL) and the uses (USELNAME) among them.
+DROP FUNCTION IF EXISTS USP_RPT_OUTPUT_DIRECTION_VER1(TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT);
+CREATE FUNCTION USP_RPT_OUTPUT_DIRECTION_VER1(P_DATE TEXT, P_BUYER TEXT, P_BSEL TEXT, P_STNO TEXT, P_ODNO TEXT,
+                                              P_USEL TEXT, P_PART TEXT, P_TEAM TEXT, P_SHIP TEXT)
+RETURNS SETOF REFCURSOR
+LANGUAGE plpgsql AS $$
+DECLARE
+    C1 REFCURSOR;
+    C2 REFCURSOR;
+    C3 REFCURSOR;
+BEGIN
+    OPEN C1 FOR
+        SELECT COALESCE(S.BUYER, '') AS "BUYER", COALESCE(S.STNO, '') AS "STNO", COALESCE(S.ODNO, '') AS "ODNO",
+               COALESCE(S.FNAME, '') AS "FNAME", COALESCE(S.CNAME, '') AS "CNAME", COALESCE(S.LOTNO, '') AS "LOTNO",
+               CASE S.BSEL WHEN '1' THEN '본작업' WHEN '2' THEN '샘플' WHEN '3' THEN '반품' ELSE '' END AS "BSEL",
+               COALESCE(S.DEST, '') AS "DEST", COALESCE(S.SHIP_METHOD, '') AS "SHIP_METHOD",
+               COALESCE('영업 ' || LTRIM(S.PART, '0') || '부', '') AS "PART",
+               COALESCE(LTRIM(S.TEAM, '0') || '팀', '') AS "TEAM",
+               COALESCE(S.USELNAME, '') AS "USELNAME", COALESCE(S.ETA, '') AS "ETA",
+               COALESCE(S.ROLL_QTY, 0) AS "ROLL_QTY", COALESCE(S.YDS, 0) AS "YDS", COALESCE(S.KG, 0) AS "KG",
+               COALESCE(S.UNIT_PRICE, 0) AS "UNIT_PRICE", COALESCE(S.YDS, 0) * COALESCE(S.UNIT_PRICE, 0) AS "AMT",
+               COALESCE(S.REMK, '') AS "REMK"
+          FROM DYE_OUT_DIRECTION_SEL(P_DATE, P_BUYER, P_BSEL, P_STNO, P_ODNO, P_USEL, P_PART, P_TEAM, P_SHIP) S
+         ORDER BY S.BUYER, S.STNO, S.ODNO, S.CNAME, S.LOTNO;
+    RETURN NEXT C1;
+    OPEN C2 FOR
+        SELECT CASE B.BSEL WHEN '1' THEN '본작업' WHEN '2' THEN '샘플' WHEN '3' THEN '반품' ELSE '' END AS "BSEL"
+          FROM (SELECT DISTINCT S.BSEL
+                  FROM DYE_OUT_DIRECTION_SEL(P_DATE, P_BUYER, P_BSEL, P_STNO, P_ODNO, P_USEL, P_PART, P_TEAM, P_SHIP) S) B
+         ORDER BY B.BSEL;
+    RETURN NEXT C2;
+    OPEN C3 FOR
+        SELECT DISTINCT COALESCE(S.USELNAME, '') AS "USELNAME"
+          FROM DYE_OUT_DIRECTION_SEL(P_DATE, P_BUYER, P_BSEL, P_STNO, P_ODNO, P_USEL, P_PART, P_TEAM, P_SHIP) S
+         ORDER BY 1;
+    RETURN NEXT C3;
+END
+$$;
+
+-- Dyeing (PRCCD 2) and printing (PRCCD 3) test report of a release (출고) number: header, lines, defects.
+CREATE TABLE IF NOT EXISTS TEST_REPORT_HEAD (
+    CHULNO       TEXT,
+    PRCCD        TEXT,
+    JISINO       NUMERIC(13, 0),   -- 지시번호, printed ########-###-##
+    BSEL         TEXT,             -- 1 본작업, 2 샘플
+    CUSTNAME     TEXT,
+    STNO         TEXT,
+    FABRIC       TEXT,
+    CNAME        TEXT,
+    LOTNO        TEXT,
+    PROC_COND    TEXT,
+    KNITTER      TEXT,
+    SCREEN       TEXT,
+    TENTERWIDTH  NUMERIC(12, 2),
+    TENTERGYD    NUMERIC(12, 2),
+    TENTERSQM    NUMERIC(12, 2),
+    TENTERLENGTH NUMERIC(12, 2),
+    TENTERWIDTH2 NUMERIC(12, 2),
+    TENTERTWIST  NUMERIC(12, 2),
+    WASHINGWIDTH NUMERIC(12, 2),
+    WASHINGGYD   NUMERIC(12, 2),
+    WASHINGSQM   NUMERIC(12, 2),
+    TUMBLELENGTH NUMERIC(12, 2),
+    TUMBLEWIDTH  NUMERIC(12, 2),
+    TUMBLETWIST  NUMERIC(12, 2),
+    PRIMARY KEY (CHULNO, PRCCD)
+);
+
+CREATE TABLE IF NOT EXISTS TEST_REPORT_LINE (
+    CHULNO   TEXT,
+    PRCCD    TEXT,
+    RLNO     INTEGER,          -- line (roll) number from 1
+    WIDTH    NUMERIC(12, 2),   -- 가공폭
+    WEIGHT   NUMERIC(12, 2),   -- 가공중량
+    YDS      NUMERIC(12, 2),   -- 가공야드
+    SQWEIGHT NUMERIC(12, 2),   -- sq중량
+    LOSS     TEXT,             -- 감량
+    JUDGE    TEXT,             -- 판정
+    PRIMARY KEY (CHULNO, PRCCD, RLNO)
+);
+
+CREATE TABLE IF NOT EXISTS TEST_REPORT_DEFECT (
+    CHULNO TEXT,
+    PRCCD  TEXT,
+    RLNO   INTEGER,
+    KCHK   TEXT,       -- defect code: group base (100 yarn, 200 dyeing/printing, 300 finishing) + number
+    GCHK   INTEGER     -- count
+);
+
+DROP FUNCTION IF EXISTS USP_RPT_TESTREPORT_VER1(TEXT, TEXT);
+CREATE FUNCTION USP_RPT_TESTREPORT_VER1(P_PRCCD TEXT, P_CHULNO TEXT)
+RETURNS SETOF REFCURSOR
+LANGUAGE plpgsql AS $$
+DECLARE
+    C1 REFCURSOR;
+    C2 REFCURSOR;
+    C3 REFCURSOR;
+BEGIN
+    OPEN C1 FOR
+        SELECT COALESCE(H.JISINO, 0) AS "지시번호", COALESCE(H.CUSTNAME, '') AS "거래처", COALESCE(H.STNO, '') AS "스타일",
+               COALESCE(H.FABRIC, '') AS "원단", COALESCE(H.CNAME, '') AS "색상명", COALESCE(H.LOTNO, '') AS "lotno",
+               COALESCE(H.PROC_COND, '') AS "가공조건", COALESCE(H.KNITTER, '') AS "편직처", COALESCE(H.SCREEN, '') AS "screen",
+               COALESCE(H.TENTERWIDTH, 0) AS "tenterwidth", COALESCE(H.TENTERGYD, 0) AS "tentergyd",
+               COALESCE(H.TENTERSQM, 0) AS "tentersqm", COALESCE(H.TENTERLENGTH, 0) AS "tenterlength",
+               COALESCE(H.TENTERWIDTH2, 0) AS "tenterwidth2", COALESCE(H.TENTERTWIST, 0) AS "tentertwist",
+               COALESCE(H.WASHINGWIDTH, 0) AS "washingwidth", COALESCE(H.WASHINGGYD, 0) AS "washinggyd",
+               COALESCE(H.WASHINGSQM, 0) AS "washingsqm", COALESCE(H.TUMBLELENGTH, 0) AS "tumblelength",
+               COALESCE(H.TUMBLEWIDTH, 0) AS "tumblewidth", COALESCE(H.TUMBLETWIST, 0) AS "tumbletwist",
+               COALESCE(H.BSEL, '') AS "BSEL"
+          FROM TEST_REPORT_HEAD H
+         WHERE H.PRCCD = P_PRCCD AND H.CHULNO = P_CHULNO;
+    RETURN NEXT C1;
+    OPEN C2 FOR
+        SELECT COALESCE(L.WIDTH, 0) AS "가공폭", COALESCE(L.WEIGHT, 0) AS "가공중량", COALESCE(L.YDS, 0) AS "가공야드",
+               COALESCE(L.SQWEIGHT, 0) AS "sq중량", COALESCE(L.LOSS, '') AS "감량", COALESCE(L.JUDGE, '') AS "판정"
+          FROM TEST_REPORT_LINE L
+         WHERE L.PRCCD = P_PRCCD AND L.CHULNO = P_CHULNO
+         ORDER BY L.RLNO;
+    RETURN NEXT C2;
+    OPEN C3 FOR
+        SELECT D.KCHK AS "KCHK", D.RLNO AS "RLNO", SUM(COALESCE(D.GCHK, 0))::INTEGER AS "GCHK"
+          FROM TEST_REPORT_DEFECT D
+         WHERE D.PRCCD = P_PRCCD AND D.CHULNO = P_CHULNO
+         GROUP BY D.KCHK, D.RLNO
+         ORDER BY D.RLNO, D.KCHK;
+    RETURN NEXT C3;
+END
+$$;
+
+-- Knitting inspection of greige rolls (database MELNEVAN_VIET in the program's SQL).
+CREATE TABLE IF NOT EXISTS KNIT_TEST_ROLL (
+    INSP_DATE TEXT,            -- yyyyMMdd
+    BSEL      TEXT,            -- 1 bulk, 2 sample
+    CUSTNAME  TEXT,
+    STNO      TEXT,
+    FABRIC    TEXT,
+    MACH_NO   TEXT,
+    ROLL_NO   TEXT,
+    ROLL_KG   NUMERIC(12, 2),
+    GRADE     TEXT,            -- A passed, B second grade, C off grade
+    DEFECT    TEXT             -- HOLE, OIL, NEEDLE, YARN, ETC or empty
+);
+
+-- One row per inspection day of @P0..@P1 (yyyyMMdd), narrowed by @P2 kind, @P3 customer, @P4 style, @P5 fabric
+-- and @P6 machine when given: roll count, weights by grade, pass rate and the weight of each defect.
+-- @P7..@P14 are the menu program's further conditions, not used by this form.
+DROP FUNCTION IF EXISTS FJFQ0510_NEW_1(TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT);
+CREATE FUNCTION FJFQ0510_NEW_1(P_FROM TEXT, P_TO TEXT, P_BSEL TEXT, P_CUST TEXT, P_STNO TEXT, P_FABRIC TEXT,
+                               P_MACH TEXT, P7 TEXT, P8 TEXT, P9 TEXT, P10 TEXT, P11 TEXT, P12 TEXT, P13 TEXT, P14 TEXT)
+RETURNS TABLE ("TITLE1" TEXT, "ROLL_CNT" INTEGER, "TOT_KG" NUMERIC, "A_KG" NUMERIC, "A_RATE" NUMERIC, "B_KG" NUMERIC,
+               "C_KG" NUMERIC, "HOLE_KG" NUMERIC, "OIL_KG" NUMERIC, "NEEDLE_KG" NUMERIC, "YARN_KG" NUMERIC, "ETC_KG" NUMERIC)
+LANGUAGE sql AS $$
+    SELECT SUBSTR(R.INSP_DATE, 1, 4) || '-' || SUBSTR(R.INSP_DATE, 5, 2) || '-' || SUBSTR(R.INSP_DATE, 7, 2),
+           COUNT(*)::INTEGER,
+           SUM(COALESCE(R.ROLL_KG, 0)),
+           SUM(CASE WHEN R.GRADE = 'A' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           ROUND(CASE WHEN SUM(COALESCE(R.ROLL_KG, 0)) = 0 THEN 0
+                      ELSE SUM(CASE WHEN R.GRADE = 'A' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END) * 100 / SUM(COALESCE(R.ROLL_KG, 0)) END, 2),
+           SUM(CASE WHEN R.GRADE = 'B' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.GRADE = 'C' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.DEFECT = 'HOLE' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.DEFECT = 'OIL' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.DEFECT = 'NEEDLE' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.DEFECT = 'YARN' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END),
+           SUM(CASE WHEN R.DEFECT = 'ETC' THEN COALESCE(R.ROLL_KG, 0) ELSE 0 END)
+      FROM KNIT_TEST_ROLL R
+     WHERE R.INSP_DATE BETWEEN P_FROM AND P_TO
+       AND (COALESCE(P_BSEL, '') = '' OR R.BSEL = P_BSEL)
+       AND (COALESCE(P_CUST, '') = '' OR R.CUSTNAME = P_CUST)
+       AND (COALESCE(P_STNO, '') = '' OR R.STNO = P_STNO)
+       AND (COALESCE(P_FABRIC, '') = '' OR R.FABRIC = P_FABRIC)
+       AND (COALESCE(P_MACH, '') = '' OR R.MACH_NO = P_MACH)
+     GROUP BY R.INSP_DATE
+     ORDER BY R.INSP_DATE
+$$;
+
+DELETE FROM T_REPORT WHERE REPORT_NAME = 'F_RPT_DYE_OUTPUT_DIRECTION';
+INSERT INTO T_REPORT (REPORT_NAME, MARGIN_TOP, MARGIN_BOTTON, REPEATROWEND, ORIENTATION, CENTERING, SELECTION)
+VALUES ('F_RPT_DYE_OUTPUT_DIRECTION', '50', '35', '6', '2', '1', '1');
+DELETE FROM T_REPORT WHERE REPORT_NAME = 'F_RPT_KNIT_TEST_REPORT';
+INSERT INTO T_REPORT (REPORT_NAME, MARGIN_TOP, MARGIN_BOTTON, REPEATROWEND, ORIENTATION, CENTERING, SELECTION)
+VALUES ('F_RPT_KNIT_TEST_REPORT', '40', '30', '10', '1', '1', '1');
+DELETE FROM T_REPORT WHERE REPORT_NAME = 'F_RPT_DYE_TEST_REPORT';
+INSERT INTO T_REPORT (REPORT_NAME, MARGIN_TOP, MARGIN_BOTTON, REPEATROWEND, ORIENTATION, CENTERING, SELECTION)
+VALUES ('F_RPT_DYE_TEST_REPORT', '40', '30', '12', '2', '1', '1');
+DELETE FROM T_REPORT WHERE REPORT_NAME = 'F_RPT_PRINT_TEST_REPORT';
+INSERT INTO T_REPORT (REPORT_NAME, MARGIN_TOP, MARGIN_BOTTON, REPEATROWEND, ORIENTATION, CENTERING, SELECTION)
+VALUES ('F_RPT_PRINT_TEST_REPORT', '40', '30', '12', '2', '1', '1');
