@@ -163,6 +163,7 @@ Public Class P_TEST_REPORT
             ProgressBar1.Maximum = DS01.Tables(0).Rows.Count + 1
 
             'DS1 DATA DISPLAY
+            srow = 5
             For Each rowData In DS01.Tables(0).Rows
 
                 ' The order number is shown grouped 8-3-2, e.g. 1234567890123 as 12345678-901-23.
@@ -223,11 +224,11 @@ Public Class P_TEST_REPORT
             '지시내역 DATA DISPLAY
             Dim sum(3) As Double : rHEIGHT = 42
             For Each rowData In DS01.Tables(1).Rows
-                ' Each time the count from srow reaches a multiple of 25, a 26-row copy of the
-                ' block starting at srow is inserted two rows below erow, its data cells are
-                ' cleared, and writing resumes there. From srow 13, the first break is at erow 37
-                ' and the block goes to row 39.
-                If erow > srow And (erow - srow + 1) Mod 25 = 0 Then
+                ' When erow reaches a block's total row (24 lines, total and defect rows make 26),
+                ' a 26-row copy of the block starting at srow is inserted two rows below erow, its
+                ' data cells are cleared, and writing resumes there. From srow 13, the first break
+                ' is at erow 37 and the block goes to row 39.
+                If erow > srow And (erow - srow + 2) Mod 26 = 0 Then
                     vS1.ActiveSheet.AddRows(erow + 2, 26)
                     '타이틀
                     vS1.ActiveSheet.CopyRange(srow, 0, erow + 2, 0, 26, vS1.ActiveSheet.ColumnCount, False)

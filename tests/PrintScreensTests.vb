@@ -105,7 +105,7 @@ Public Class PrintScreensTests
             Assert.Equal(New Size(41, 29), Picture(F, 7, 15))
             ' BLUE (one line, its total), RED (two lines, its total), then the screen order
             Assert.Equal({"BLUE PASTE", "합 계", "RED PASTE", "BINDER", "합 계"}, Texts(F, 5, 13, 5))
-            Assert.Equal({"", "", "2.5%", "10%", ""}, Texts(F, 7, 13, 5))
+            Assert.Equal({"", "", "2.500%", "10.000%", ""}, Texts(F, 7, 13, 5))
             Assert.Equal({"1.400", "1.400", "3.000", "12.000", "15.000"}, Texts(F, 9, 13, 5))
             Assert.Equal({"0.000", "0.000", "0.200", "-0.500", "-0.300"}, Texts(F, 13, 13, 5))
             Assert.Equal({"7.5", "1.RED  2.BLUE"}, {Text(F, 17, 8), Text(F, 18, 1)})
@@ -162,7 +162,7 @@ Public Class PrintScreensTests
             Assert.Equal({"1", "2", "3", "4"}, Texts(F, 0, 13, 4))
             Assert.Equal({"58.0", "59.0", "57.0"}, Texts(F, 1, 13, 3))
             ' total row: average width, summed weight and yards; defect counts by code 101, 203 (dyeing), 302
-            Assert.Equal({"58", "62.0", "150"}, {Text(F, 37, 1), Text(F, 37, 2), Text(F, 37, 3)})
+            Assert.Equal({"58", "62.00", "150"}, {Text(F, 37, 1), Text(F, 37, 2), Text(F, 37, 3)})
             Assert.Equal({"3", "4", "1"}, {Text(F, 13, 5), Text(F, 15, 20), Text(F, 14, 31)})
             Assert.Equal({"3", "4", "1", "0"}, {Text(F, 37, 5), Text(F, 37, 20), Text(F, 37, 31), Text(F, 37, 6)})
         Finally
@@ -180,7 +180,7 @@ Public Class PrintScreensTests
             Assert.Equal({"47", "48", "cong" & vbCrLf & "합계", "Noi dung hu" & vbCrLf & "불량내용", "49"}, Texts(F, 0, 61, 5))
             Assert.Equal({"21.0", "20.0", "", "", "21.0"}, Texts(F, 2, 61, 5))
             OnUi(Sub() Assert.Equal(91, Sheet(F).RowCount))
-            Assert.Equal({"58", "1,025.0", "2,500"}, {Text(F, 89, 1), Text(F, 89, 2), Text(F, 89, 3)})
+            Assert.Equal({"58", "1,025.00", "2,500"}, {Text(F, 89, 1), Text(F, 89, 2), Text(F, 89, 3)})
             Press(F, Keys.Control Or Keys.S)
             Assert.Equal({"BUYER-T", ""}, {Text(F, 5, 15), Text(F, 13, 15)})
             Assert.Equal("49", Text(F, 65, 0))
@@ -201,8 +201,8 @@ Public Class PrintScreensTests
             Assert.Equal("BÁO CÁO KIỂM TRA COTTON JERSEY HÀNG THƯỜNG - 싱글 / 편직 본작업 검사 보고서", Text(F, 1, 3))
             Assert.Equal({"거래처 : BUYER-T", "보고자 : TESTER", "비고"}, {Text(F, 2, 0), Text(F, 4, 0), Text(F, 5, 0)})
             Assert.Equal({"2030-12-01", "2030-12-02", ""}, Texts(F, 0, 11, 3))
-            Assert.Equal({"2", "38.0", "20.0", "52.63", "18.0"}, Enumerable.Range(1, 5).Select(Function(c) Text(F, 11, c)).ToArray())
-            Assert.Equal({"3", "60.0", "42.0", "70.0", "18.0"}, Enumerable.Range(1, 5).Select(Function(c) Text(F, 67, c)).ToArray())
+            Assert.Equal({"2", "38.00", "20.00", "52.63", "18.00"}, Enumerable.Range(1, 5).Select(Function(c) Text(F, 11, c)).ToArray())
+            Assert.Equal({"3", "60.00", "42.00", "70.00", "18.00"}, Enumerable.Range(1, 5).Select(Function(c) Text(F, 67, c)).ToArray())
         Finally
             Close(F)
             Exec("DELETE FROM KNIT_TEST_ROLL WHERE CUSTNAME = 'BUYER-T'")

@@ -93,7 +93,7 @@ Namespace FarPoint.Win.Spread
                     Dim c As Integer = cell.ColumnIndex
                     Dim v As Object = CellValue(cell)
                     If v IsNot Nothing Then sv.SetValue(r, c, v)
-                    ReadStyle(wb, cell.CellStyle, sv.Cells(r, c), fonts)
+                    ReadStyle(wb, cell.CellStyle, sv.Cells(r, c), fonts, Style(ws, r, c + 1), Style(ws, r + 1, c))
                 Next
             Next
             For i As Integer = 0 To ws.NumMergedRegions - 1
@@ -119,7 +119,17 @@ Namespace FarPoint.Win.Spread
             Return Nothing
         End Function
 
-        Private Sub ReadStyle(ByVal wb As SS.IWorkbook, ByVal cs As SS.ICellStyle, ByVal target As Cell, ByVal fonts As Dictionary(Of Short, Font))
+        Private Function Style(ByVal ws As SS.ISheet, ByVal r As Integer, ByVal c As Integer) As SS.ICellStyle
+            Dim row As SS.IRow = ws.GetRow(r)
+            If row Is Nothing Then Return Nothing
+            Dim cell As SS.ICell = row.GetCell(c)
+            If cell Is Nothing Then Return Nothing
+            Return cell.CellStyle
+        End Function
+
+        ''' <summary>Formatting of a cell. A line the cell shares with the cell to its right (below)
+        ''' is drawn once, by that cell.</summary>
+        Private Sub ReadStyle(ByVal wb As SS.IWorkbook, ByVal cs As SS.ICellStyle, ByVal target As Cell, ByVal fonts As Dictionary(Of Short, Font), ByVal right As SS.ICellStyle, ByVal below As SS.ICellStyle)
             If cs Is Nothing Then Return
             Dim f As SS.IFont = cs.GetFont(wb)
             If f IsNot Nothing Then
@@ -148,8 +158,10 @@ Namespace FarPoint.Win.Spread
                 Case SS.VerticalAlignment.Bottom : target.VerticalAlignment = CellVerticalAlignment.Bottom
             End Select
             If cs.WrapText Then target.CellType = New CellType.TextCellType With {.WordWrap = True}
-            If cs.BorderLeft <> SS.BorderStyle.None OrElse cs.BorderTop <> SS.BorderStyle.None OrElse cs.BorderRight <> SS.BorderStyle.None OrElse cs.BorderBottom <> SS.BorderStyle.None Then
-                target.Border = New FarPoint.Win.ComplexBorder(Side(cs.BorderLeft), Side(cs.BorderTop), Side(cs.BorderRight), Side(cs.BorderBottom))
+            Dim rightSide As SS.BorderStyle = If(right IsNot Nothing AndAlso right.BorderLeft <> SS.BorderStyle.None, SS.BorderStyle.None, cs.BorderRight)
+            Dim bottomSide As SS.BorderStyle = If(below IsNot Nothing AndAlso below.BorderTop <> SS.BorderStyle.None, SS.BorderStyle.None, cs.BorderBottom)
+            If cs.BorderLeft <> SS.BorderStyle.None OrElse cs.BorderTop <> SS.BorderStyle.None OrElse rightSide <> SS.BorderStyle.None OrElse bottomSide <> SS.BorderStyle.None Then
+                target.Border = New FarPoint.Win.ComplexBorder(Side(cs.BorderLeft), Side(cs.BorderTop), Side(rightSide), Side(bottomSide))
             End If
             If cs.FillPattern = SS.FillPattern.SolidForeground Then
                 Dim rgb As Byte() = Nothing

@@ -5,9 +5,8 @@
 ' smart print rules (scale, landscape) against SmartPrintPagesWide/Tall, shapes; Preview opens a
 ' PrintPreviewDialog, ShowPrintDialog a PrintDialog, and the pages go to the printer.
 '
-' Page geometry is worked out in sheet pixels (1/96 inch). Printer pages are drawn in points and
-' previews in the preview's own units (Mono places text wrongly in other units); fonts are sized
-' so that a point stays a point under the pixel-to-page scaling.
+' Page geometry is worked out in sheet pixels (1/96 inch); a page is drawn on the preview's bitmap,
+' or for the printer on a bitmap of its own that is then printed.
 
 Imports System.Drawing.Printing
 Imports System.Globalization
@@ -248,6 +247,7 @@ Namespace FarPoint.Win.Spread
         Private m_Page As Integer
         ''' <summary>True once pages went to a printer (not only to a preview).</summary>
         Friend Printed As Boolean
+        Private Const PrintDpi As Integer = 200
 
         Friend Sub New(ByVal sheet As SheetView, ByVal info As PrintInfo)
             m_Sheet = sheet : m_Info = info
@@ -269,21 +269,38 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
-            Dim g As Graphics = e.Graphics
-            Dim preview As Boolean = TypeOf PrintController Is PreviewPrintController
-            If Not preview Then Printed = True
-            ' Printer pages in points; a preview keeps its own unit (1/100 inch).
-            If Not preview Then g.PageUnit = GraphicsUnit.Point
-            Dim unitsPerInch As Single = If(g.PageUnit = GraphicsUnit.Point, 72.0F, 100.0F)
-            g.ScaleTransform(unitsPerInch / 96.0F, unitsPerInch / 96.0F)
+            If TypeOf PrintController Is PreviewPrintController Then
+                ' A preview draws on a bitmap of the paper in hundredths of an inch.
+                DrawPage(e.Graphics, 100)
+            Else
+                ' Mono's printer surface misplaces and drops text drawn under a scale: the page is
+                ' drawn on a bitmap, as on screen, and the bitmap printed.
+                Printed = True
+                Using bmp As New Bitmap(CInt(m_Plan.PageW * PrintDpi / 96), CInt(m_Plan.PageH * PrintDpi / 96))
+                    bmp.SetResolution(96, 96)
+                    Using bg As Graphics = Graphics.FromImage(bmp)
+                        bg.Clear(Color.White)
+                        bg.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+                        DrawPage(bg, PrintDpi)
+                    End Using
+                    e.Graphics.PageUnit = GraphicsUnit.Point
+                    e.Graphics.DrawImage(bmp, New RectangleF(0, 0, m_Plan.PageW * 0.75F, m_Plan.PageH * 0.75F))
+                End Using
+            End If
+            m_Page += 1
+            e.HasMorePages = m_Page < m_Plan.Pages.Count
+        End Sub
+
+        ''' <summary>The current page on a surface of unitsPerInch units to the inch; fonts are sized
+        ''' so that a point stays a point under the pixel-to-surface scaling.</summary>
+        Private Sub DrawPage(ByVal g As Graphics, ByVal unitsPerInch As Single)
             Using probe As New Font(FontFamily.GenericSansSerif, 72, GraphicsUnit.Point)
                 Dim unitsPerPoint As Single = probe.GetHeight(g) / probe.GetHeight(72)
+                g.ScaleTransform(unitsPerInch / 96.0F, unitsPerInch / 96.0F)
                 Using o As New RenderOptions With {.ShowGrid = m_Info.ShowGrid, .ShowColor = m_Info.ShowColor, .Zoom = m_Plan.Scale, .FontScale = 96.0F / (72.0F * unitsPerPoint)}
                     PaintPage(g, m_Plan.Pages(m_Page), o)
                 End Using
             End Using
-            m_Page += 1
-            e.HasMorePages = m_Page < m_Plan.Pages.Count
         End Sub
 
         Private Sub PaintPage(ByVal g As Graphics, ByVal page As PrintedPage, ByVal o As RenderOptions)

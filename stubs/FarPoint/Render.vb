@@ -244,9 +244,9 @@ Namespace FarPoint.Win.Spread
                     If sheet.GridShowHorizontal Then g.DrawLine(p, rect.X, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
                 End Using
             End If
-            ' Content keeps clear of the border's inset and the cell's padding, and of the grid line.
-            Dim inner As New Rectangle(rect.X + 1, rect.Y, rect.Width - 3, rect.Height - 1)
-            If style.BorderValue IsNot Nothing Then inner = Shrink(inner, style.BorderValue.Inset)
+            ' Content keeps clear of the border's inset (else of the grid line) and of the cell's padding.
+            Dim inner As New Rectangle(rect.X, rect.Y, rect.Width - 1, rect.Height - 1)
+            If style.BorderValue IsNot Nothing Then inner = Shrink(rect, style.BorderValue.Inset)
             If style.PaddingValue IsNot Nothing Then inner = Shrink(inner, style.PaddingValue)
             CallPaint(g, inner, style, ct, value, selected, o)
             If style.BorderValue IsNot Nothing Then style.BorderValue.Paint(g, rect.X, rect.Y, rect.Width, rect.Height)
@@ -302,8 +302,32 @@ Namespace FarPoint.Win.Spread
                         font = own
                     End If
                 End If
+                ' Mono leaves out a line that does not fit its layout rectangle with room to spare:
+                ' the rectangle grows round the alignment point instead, and the cell's clip cuts
+                ' what overflows.
+                Dim lay As New RectangleF(r.X, r.Y, r.Width, r.Height)
+                Dim size As SizeF = If(wrap, g.MeasureString(text, font, r.Width, sf), g.MeasureString(text, font, New PointF(0, 0), sf))
+                Dim lineH As Single = size.Height
+                If Not wrap Then
+                    Dim textW As Single = size.Width + 4
+                    If textW > lay.Width Then
+                        Select Case sf.Alignment
+                            Case StringAlignment.Center : lay.X -= (textW - lay.Width) / 2
+                            Case StringAlignment.Far : lay.X -= textW - lay.Width
+                        End Select
+                        lay.Width = textW
+                    End If
+                End If
+                lineH += 3
+                If lineH > lay.Height Then
+                    Select Case sf.LineAlignment
+                        Case StringAlignment.Center : lay.Y -= (lineH - lay.Height) / 2
+                        Case StringAlignment.Far : lay.Y -= lineH - lay.Height
+                    End Select
+                    lay.Height = lineH
+                End If
                 Using b As New SolidBrush(a.ForeColor)
-                    g.DrawString(text, font, b, New RectangleF(r.X, r.Y, r.Width, r.Height), sf)
+                    g.DrawString(text, font, b, lay, sf)
                 End Using
                 If own IsNot Nothing Then own.Dispose()
             End Using
