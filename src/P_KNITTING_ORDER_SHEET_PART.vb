@@ -93,7 +93,7 @@ Public Class P_KNITTING_ORDER_SHEET_PART
         ' The signature image is applied only when the template defines a shape named
         ' "rectangle1".
         If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = False Then
-            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             DirectCast(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
         End If
 
@@ -817,7 +817,7 @@ Public Class P_KNITTING_ORDER_SHEET_PART
                 .RepeatRowEnd = 3
                 .Orientation = PrintOrientation.Landscape '페이지방향설정
 
-                .Images = {Image.FromFile(Application.StartupPath & "\logo.jpg")}
+                .Images = {Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
                 ' /r right-aligns the footer and /g"0" draws Images(0), the logo loaded above.
                 .Footer = "/r /g""0"" "
                 .Centering = CType(T_REPORT.D_REPORT.CENTERING, FarPoint.Win.Spread.Centering)

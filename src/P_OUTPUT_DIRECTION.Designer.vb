@@ -182,7 +182,7 @@ Partial Class P_OUTPUT_DIRECTION
         Me.ClientSize = New System.Drawing.Size(1184, 566)
         Me.ContextMenuStrip = Me.cmsMain
         Me.Location = New System.Drawing.Point(0, 0)
-        Me.Name = "P_COMMERCIAL_INVOICE"
+        Me.Name = "P_OUTPUT_DIRECTION"
         Me.Text = ""
         Me.Controls.SetChildIndex(Me.pnlTop, 0)
         Me.Controls.SetChildIndex(Me.pnlMain, 0)

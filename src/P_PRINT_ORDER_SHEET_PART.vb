@@ -170,7 +170,7 @@ Public Class P_PRINT_ORDER_SHEET_PART
         ' The sign picture is placed only when the template has a shape named rectangle1.
         If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = True Then
         Else
-            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+            CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
             CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Centered
         End If
 
@@ -458,7 +458,7 @@ Public Class P_PRINT_ORDER_SHEET_PART
 
             If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = True Then
             Else
-                CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(Application.StartupPath & "\SIGN.PNG"))
+                CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(Application.StartupPath, "SIGN.PNG")))
                 CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Centered
             End If
         End If
@@ -1001,7 +1001,7 @@ Public Class P_PRINT_ORDER_SHEET_PART
                     ' J starts at 1 and grows by one for each SEL 1 row, so J - 1 is the number of
                     ' detail rows in the group. The loop adds 8 - J rows. With two detail rows, J
                     ' is 3 and five blank rows are added, making seven rows in all.
-                    If J < 7 Then
+                    If J < 8 Then
                         XJBGU_NAME = getCell(vS1, 12, DETL_ROW - J + 1)
 
                         For Q As Integer = J To 7
@@ -1046,29 +1046,29 @@ Public Class P_PRINT_ORDER_SHEET_PART
                             ' 1 (SCRNO) and column 12 (IMG_NO). .JPG is tried before .JPEG. If
                             ' neither file exists, the cell keeps the image cell type but has no
                             ' picture.
-                            If System.IO.File.Exists("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPG") Then
-                                pictureImage = Image.FromFile("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPG")
+                            If System.IO.File.Exists(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPG") Then
+                                pictureImage = Image.FromFile(IO.Path.Combine(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - 7)), Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPG"))
                                 vS1.ActiveSheet.Cells(DETL_ROW - 7, 12).Value = pictureImage
                             Else
-                                If System.IO.File.Exists("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPEG") Then
-                                    pictureImage = Image.FromFile("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPEG")
+                                If System.IO.File.Exists(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - 7)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPEG") Then
+                                    pictureImage = Image.FromFile(IO.Path.Combine(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - 7)), Trim(getCell(vS1, 12, DETL_ROW - 7)) & ".JPEG"))
                                     vS1.ActiveSheet.Cells(DETL_ROW - 7, 12).Value = pictureImage
                                 End If
                             End If
                         End If
                         J = 1
                     ElseIf J >= 7 Then
-                        ' Groups with six or more detail rows are not padded. Here the picture row
-                        ' is found by counting J rows back from the subtotal.
-                        If Pub.POS <> "2" And (Trim(getData(vS1, 0, DETL_ROW - J)) = "나염" Or Trim(getData(vS1, 0, DETL_ROW - J)) = "기모") Then
-                            vS1.ActiveSheet.Cells(DETL_ROW - J, 12).CellType = CellType5
-                            If System.IO.File.Exists("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - J)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J)) & ".JPG") Then
-                                pictureImage = Image.FromFile("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - J)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J)) & ".JPG")
-                                vS1.ActiveSheet.Cells(DETL_ROW - J, 12).Value = pictureImage
+                        ' Groups with seven or more detail rows are not padded. Here the picture row
+                        ' is the group's first row, J - 1 rows above the subtotal.
+                        If Pub.POS <> "2" And (Trim(getData(vS1, 0, DETL_ROW - J + 1)) = "나염" Or Trim(getData(vS1, 0, DETL_ROW - J + 1)) = "기모") Then
+                            vS1.ActiveSheet.Cells(DETL_ROW - J + 1, 12).CellType = CellType5
+                            If System.IO.File.Exists(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - J + 1)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J + 1)) & ".JPG") Then
+                                pictureImage = Image.FromFile(IO.Path.Combine(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - J + 1)), Trim(getCell(vS1, 12, DETL_ROW - J + 1)) & ".JPG"))
+                                vS1.ActiveSheet.Cells(DETL_ROW - J + 1, 12).Value = pictureImage
                             Else
-                                If System.IO.File.Exists("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - J)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J)) & ".JPEG") Then
-                                    pictureImage = Image.FromFile("\\192.168.2.3" & "\Image\DESIGN\" & Trim(getCell(vS1, 1, DETL_ROW - J)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J)) & ".JPEG")
-                                    vS1.ActiveSheet.Cells(DETL_ROW - J, 12).Value = pictureImage
+                                If System.IO.File.Exists(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - J + 1)) & "\" & Trim(getCell(vS1, 12, DETL_ROW - J + 1)) & ".JPEG") Then
+                                    pictureImage = Image.FromFile(IO.Path.Combine(cNET_IMAGE_PATH & Trim(getCell(vS1, 1, DETL_ROW - J + 1)), Trim(getCell(vS1, 12, DETL_ROW - J + 1)) & ".JPEG"))
+                                    vS1.ActiveSheet.Cells(DETL_ROW - J + 1, 12).Value = pictureImage
                                 End If
                             End If
                         End If
@@ -1518,7 +1518,7 @@ Public Class P_PRINT_ORDER_SHEET_PART
 
                 .RepeatRowEnd = 3
 
-                .Images = New System.Drawing.Image() {System.Drawing.Image.FromFile(Application.StartupPath & "\logo.jpg")}
+                .Images = New System.Drawing.Image() {System.Drawing.Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
                 ' Right-aligned footer holding image 0 of Images, the logo loaded above.
                 .Footer = "/r /g""0"" "
                 .Orientation = FarPoint.Win.Spread.PrintOrientation.Landscape

@@ -387,9 +387,9 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
                 setData(vS1, 24, iRow, dr01.Item("WORK_RATE"), "", False)
 
                 If Param_Arr(6) = "" Then
-                    ' Total rows (합계, 소계, 계 in column 19) always show their value, even 0. Detail
+                    ' Total rows (합계, 소계 in column 19, 계 in column 20) always show their value, even 0. Detail
                     ' rows show a blank instead of 0.
-                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 19, iRow)) = "계" Then
+                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 20, iRow)) = "계" Then
                         setData(vS1, 25, iRow, dr01.Item("TARGET_QTY"), "", False)
                         setData(vS1, 26, iRow, dr01.Item("TARGET_AMT"), "", False)
                     Else
@@ -397,14 +397,14 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
                         setData(vS1, 26, iRow, IIf(dr01.Item("TARGET_AMT") = 0, "", dr01.Item("TARGET_AMT")), "", False)
                     End If
                 ElseIf Param_Arr(6) = "1" Then
-                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 19, iRow)) = "계" Then
+                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 20, iRow)) = "계" Then
                         setData(vS1, 25, iRow, dr01.Item("TARGET_QTY"), "", False)
                     Else
                         setData(vS1, 25, iRow, IIf(dr01.Item("TARGET_QTY") = 0, "", dr01.Item("TARGET_QTY")), "", False)
                     End If
 
                 Else
-                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 19, iRow)) = "계" Then
+                    If Trim(getData(vS1, 19, iRow)) = "합계" Or Trim(getData(vS1, 19, iRow)) = "소계" Or Trim(getData(vS1, 20, iRow)) = "계" Then
                         setData(vS1, 25, iRow, dr01.Item("TARGET_AMT"), "", False)
                     Else
                         setData(vS1, 25, iRow, IIf(dr01.Item("TARGET_AMT") = 0, "", dr01.Item("TARGET_AMT")), "", False)

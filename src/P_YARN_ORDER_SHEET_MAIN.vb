@@ -90,7 +90,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
             ' Only a template that has a "rectangle1" shape gets the SIGN.PNG image, stretched to
             ' fill it.
             If IsNothing(vS1.ActiveSheet.GetShape("rectangle1")) = False Then
-                CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(System.Windows.Forms.Application.StartupPath & "\SIGN.PNG"))
+                CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage = New FarPoint.Win.Picture(Image.FromFile(IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "SIGN.PNG")))
                 CType(vS1.ActiveSheet.GetShape("rectangle1"), FarPoint.Win.ElementWindowless).BackgroundImage.Style = FarPoint.Win.RenderStyle.Stretch
             End If
         End If
@@ -923,7 +923,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
 
                 ' If logo.jpg is missing from the startup folder, this throws and the catch skips
                 ' the rest of the setup.
-                .Images = New Image() {System.Drawing.Image.FromFile(Application.StartupPath & "\logo.jpg")}
+                .Images = New Image() {System.Drawing.Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
                 ' In the footer, /r right-aligns and /g"0" draws Images(0), the logo.
                 .Footer = "/r /g""0"" "
                 .Orientation = PrintOrientation.Landscape

@@ -28,6 +28,7 @@ Namespace FarPoint.Win.Spread
                     Using dlg As New PrintPreviewDialog()
                         dlg.Document = doc
                         dlg.UseAntiAlias = True
+                        dlg.WindowState = FormWindowState.Maximized
                         dlg.ShowDialog(owner)
                     End Using
                     ' A preview alone ends here; with a print dialog the pages are printed after it.
@@ -39,6 +40,7 @@ Namespace FarPoint.Win.Spread
                         dlg.UseEXDialog = True
                         If dlg.ShowDialog(owner) <> DialogResult.OK Then Return
                     End Using
+                    doc.Orient(doc.Landscape)
                 End If
                 doc.PrintController = If(PagePrintController, New StandardPrintController())
                 doc.Print()
@@ -252,24 +254,44 @@ Namespace FarPoint.Win.Spread
         Friend Sub New(ByVal sheet As SheetView, ByVal info As PrintInfo)
             m_Sheet = sheet : m_Info = info
             DocumentName = If(String.IsNullOrEmpty(info.JobName), sheet.SheetName, info.JobName)
-            DefaultPageSettings.Landscape = PrintPlan.Make(sheet, info, Paper(DefaultPageSettings), PrintPlan.Orientations(info)).Landscape
+            Orient(PrintPlan.Make(sheet, info, Paper(), PrintPlan.Orientations(info)).Landscape)
         End Sub
 
         ''' <summary>Paper size in sheet pixels, upright.</summary>
-        Private Shared Function Paper(ByVal ps As PageSettings) As Size
-            Dim s As PaperSize = ps.PaperSize
-            Return New Size(CInt(s.Width * 0.96), CInt(s.Height * 0.96))
+        Private Function Paper() As Size
+            Dim s As PaperSize = DefaultPageSettings.PaperSize
+            Return New Size(CInt(Math.Min(s.Width, s.Height) * 0.96), CInt(Math.Max(s.Width, s.Height) * 0.96))
         End Function
 
+        ''' <summary>Landscape pages are given as turned paper, not by the Landscape flag: Mono hands
+        ''' that flag on to CUPS, whose filters then turn every page after the first. A flag set
+        ''' in the print dialog is turned into paper the same way.</summary>
+        Friend Sub Orient(ByVal landscape As Boolean)
+            Dim ps As PageSettings = DefaultPageSettings
+            If ps.Landscape Then
+                landscape = True
+                ps.Landscape = False
+            End If
+            Dim p As PaperSize = ps.PaperSize
+            If (p.Width > p.Height) <> landscape Then ps.PaperSize = New PaperSize(p.PaperName, p.Height, p.Width)
+        End Sub
+
+        Friend ReadOnly Property Landscape() As Boolean
+            Get
+                Dim p As PaperSize = DefaultPageSettings.PaperSize
+                Return p.Width > p.Height
+            End Get
+        End Property
+
         Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)
-            m_Plan = PrintPlan.Make(m_Sheet, m_Info, Paper(DefaultPageSettings), New Boolean() {DefaultPageSettings.Landscape})
+            m_Plan = PrintPlan.Make(m_Sheet, m_Info, Paper(), New Boolean() {Landscape})
             m_Page = 0
             MyBase.OnBeginPrint(e)
         End Sub
 
         Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
             MyBase.OnPrintPage(e)
-            If TypeOf PrintController Is PreviewPrintController Then
+            If PrintController IsNot Nothing AndAlso PrintController.IsPreview Then
                 ' A preview draws on a bitmap of the paper in hundredths of an inch.
                 DrawPage(e.Graphics, 100)
             Else
@@ -283,8 +305,11 @@ Namespace FarPoint.Win.Spread
                         bg.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                         DrawPage(bg, PrintDpi)
                     End Using
+                    ' Mono keeps one Graphics for all pages and sets each page up in its page unit.
+                    Dim unit As GraphicsUnit = e.Graphics.PageUnit
                     e.Graphics.PageUnit = GraphicsUnit.Point
                     e.Graphics.DrawImage(bmp, New RectangleF(0, 0, m_Plan.PageW * 0.75F, m_Plan.PageH * 0.75F))
+                    e.Graphics.PageUnit = unit
                 End Using
             End If
             m_Page += 1
