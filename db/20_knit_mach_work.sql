@@ -53,7 +53,7 @@ $$;
 -- The rows of the report, with every column any of the four screens reads.
 -- P0 base date, P1 생산과 code, P2 item group code, P3 work 1 본작업/2 샘플/else both, P4 grouping
 -- 1 생산과-품목-호기 / 2 품목-생산과-호기 / else 개인-품목-호기 (호기-품목-개인 for report kind 6),
--- P5 shift A/B/else both, P6 measure (shape only), P7 report kind: 5/6 설비 also lists the idle machines.
+-- P5 shift A/B/else both, P6 measure and P7 report kind (the shape, see FJFQ0304_MACH_WORK).
 -- Totals: '계' after each group of the first two columns, '소계' after each first-column group, '합계' at the end
 -- (호기-품목-개인: '합계' only). The M* columns are month-to-date up to P0.
 DROP FUNCTION IF EXISTS FJFQ0304_MACH_WORK_ROWS(TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT, TEXT);
@@ -72,8 +72,7 @@ LANGUAGE SQL STABLE AS $$
 WITH P AS (
     SELECT REGEXP_REPLACE(COALESCE(P0, ''), '[-/ ]', '', 'g') AS D,
            COALESCE(P1, '') AS FT, COALESCE(P2, '') AS TG, COALESCE(P3, '') AS GUBN, COALESCE(P5, '') AS SH,
-           CASE WHEN P4 = '1' THEN '1' WHEN P4 = '2' THEN '2' WHEN P7 = '6' THEN 'M' ELSE 'P' END AS MODE,
-           COALESCE(P7, '') IN ('5', '6') AS ALL_MACH
+           CASE WHEN P4 = '1' THEN '1' WHEN P4 = '2' THEN '2' WHEN P7 = '6' THEN 'M' ELSE 'P' END AS MODE
 ), W AS (   -- work of the month up to the base date, by the filters
     SELECT COALESCE(M.FT_NAME, '') AS FT_NAME, COALESCE(G.TG_NAME, '') AS TG_NAME, COALESCE(M.MACH_NAME, '') AS MACH_NAME,
            COALESCE(X.EMP_KNAME, '') AS EMP_KNAME, X.AB, X.WORK_DATE = P.D AS IS_DAY,
@@ -88,12 +87,6 @@ WITH P AS (
     WHERE X.WORK_DATE BETWEEN LEFT(P.D, 6) || '01' AND P.D
       AND (P.FT = '' OR M.FT_CODE = P.FT) AND (P.TG = '' OR X.TG_CODE = P.TG)
       AND (P.GUBN NOT IN ('1', '2') OR X.WORK_GUBN = P.GUBN) AND (P.SH NOT IN ('A', 'B') OR X.AB = P.SH)
-), I AS (   -- 설비: the machines with no such work on the base date, with zeros
-    SELECT COALESCE(M.FT_NAME, '') AS FT_NAME, '' AS TG_NAME, COALESCE(M.MACH_NAME, '') AS MACH_NAME,
-           M.COM_NAME, M.DEPT, M.TEAM, M.MACH_FEEDER, M.CHIM_SU
-    FROM MK_MACH M, P
-    WHERE P.ALL_MACH AND P.TG = '' AND (P.FT = '' OR M.FT_CODE = P.FT)
-      AND NOT EXISTS (SELECT 1 FROM W WHERE W.IS_DAY AND W.MACH_NAME = COALESCE(M.MACH_NAME, '') AND W.FT_NAME = COALESCE(M.FT_NAME, ''))
 ), R AS (   -- detail rows: one per 생산과, 품목, 호기, 작업자 and 조 working on the base date
     SELECT FT_NAME, TG_NAME, MACH_NAME, EMP_KNAME, AB,
            MAX(COM_NAME) AS COM_NAME, MAX(DEPT) AS DEPT, MAX(TEAM) AS TEAM, MAX(STYLE_NO) AS STYLE_NO,
@@ -113,16 +106,12 @@ WITH P AS (
            SUM(TARGET_QTY) AS MTARGET_QTY, SUM(MAKE_QTY) AS MMAKE_QTY,
            SUM(TARGET_QTY * UNIT_PRICE) AS MTARGET_AMT, SUM(MAKE_QTY * UNIT_PRICE) AS MMAKE_AMT
     FROM W GROUP BY FT_NAME, TG_NAME, MACH_NAME, EMP_KNAME, AB HAVING BOOL_OR(IS_DAY)
-    UNION ALL
-    SELECT FT_NAME, TG_NAME, MACH_NAME, '', '', COM_NAME, DEPT, TEAM, NULL, NULL, NULL, NULL, NULL,
-           MACH_FEEDER, NULL, CHIM_SU, NULL, NULL, NULL, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0
-    FROM I
 ), K AS (   -- the grouping columns in the order of the chosen layout
     SELECT R.*,
            CASE P.MODE WHEN '1' THEN FT_NAME WHEN '2' THEN TG_NAME WHEN 'P' THEN EMP_KNAME ELSE MACH_NAME END AS K0,
-           CASE P.MODE WHEN '1' THEN TG_NAME WHEN '2' THEN FT_NAME ELSE TG_NAME END AS K1,
+           CASE P.MODE WHEN '2' THEN FT_NAME ELSE TG_NAME END AS K1,
            CASE P.MODE WHEN 'M' THEN EMP_KNAME ELSE MACH_NAME END AS K2,
-           CASE P.MODE WHEN '1' THEN EMP_KNAME WHEN '2' THEN EMP_KNAME WHEN 'P' THEN FT_NAME ELSE FT_NAME END AS K3
+           CASE WHEN P.MODE IN ('1', '2') THEN EMP_KNAME ELSE FT_NAME END AS K3
     FROM R, P
 ), T AS (   -- LVL 0 detail, 1 계, 2 소계, 3 합계
     SELECT CASE WHEN GROUPING(K2) = 0 THEN 0 WHEN GROUPING(K1) = 0 THEN 1 WHEN GROUPING(K0) = 0 THEN 2 ELSE 3 END AS LVL,

@@ -138,6 +138,7 @@ LANGUAGE SQL STABLE AS $$
         FROM l
         GROUP BY GROUPING SETS ((l.SOP_GUBN, l.G1, l.G2, l.G3, l.AUTOKEY), (l.SOP_GUBN, l.G1, l.G2, l.G3),
                                 (l.SOP_GUBN, l.G1), (l.SOP_GUBN), ())
+        HAVING COUNT(*) > 0
     )
     SELECT r.SEQ, r.NUM,
            CASE WHEN P14 = '1' THEN r.K1 ELSE r.K2 END, CASE WHEN P14 = '1' THEN r.K2 ELSE r.K3 END,
@@ -181,6 +182,7 @@ BEGIN
                CASE WHEN GROUPING(l.AUTOKEY) = 1 THEN '' ELSE MAX(l.SOYO_MEMO) END AS "SOYO_MEMO"
         FROM FJFQ0107_6_JAN_LINES(P0, P1, P2, P8) l
         GROUP BY ROLLUP (l.SOP_GUBN, l.COM_CODE, l.TG_CODE, l.BUYER, l.AUTOKEY)
+        HAVING COUNT(*) > 0
         ORDER BY GROUPING(l.SOP_GUBN), l.SOP_GUBN, GROUPING(l.COM_CODE), l.COM_CODE, GROUPING(l.TG_CODE), l.TG_CODE,
                  GROUPING(l.BUYER), l.BUYER, GROUPING(l.AUTOKEY), MAX(l.STYLE_NO), l.AUTOKEY;
     ELSIF P14 = '1' THEN

@@ -629,7 +629,7 @@ Public Class P_KNITTING_ORDER_SHEET_PART
                             ' end, and the next run starts on the following row.
                             If (ROW_CNT > 4 And (ROW_CNT - 4 + 1) Mod 40 = 0) Then
                                 If (ROW_CNT - S_CNT) <> 0 Then
-                                    vS1.ActiveSheet.AddSpanCell(S_CNT, 2, (ROW_CNT - S_CNT + 1), 2)
+                                    vS1.ActiveSheet.AddSpanCell(S_CNT, 1, (ROW_CNT - S_CNT + 1), 2)
                                 End If
                                 S_CNT = ROW_CNT + 1
                             End If

@@ -44,6 +44,7 @@ Public Class P_REPORT
 
         objMARGINTOP.Data = "75"
         objMARGINBOTTON.Data = "35"
+        objREPEATROWEND.Data = "-1"
         ' Selection indexes are stored plus one, so the stored value equals the shown number.
         ' Index 0 shows "1" and is saved as 1.
         objSELECTION.Data = "1;2;3;4;5;6;7;8;9"
@@ -100,7 +101,7 @@ Public Class P_REPORT
         End If
         ' Templates live in the startup folder as <name>.xml. Reopening builds the same path from
         ' the listed name.
-        Dim path = Application.StartupPath & "\" & objREPORTNAME.Data
+        Dim path = Application.StartupPath & "\" & Trim(objREPORTNAME.Data)
         ' The check runs before any file or row is written.
         If Trim(objREPORTNAME.Data) = "" Then
             MsgBox("FILE 명이 등록 되지 않았습니다. ")
@@ -253,8 +254,8 @@ Public Class P_REPORT
         Try
             objFONTSIZE.Data = Trim(vS1.ActiveSheet.Cells(e.Row, e.Column).Font.Size)
             objFONT.Data = Trim(vS1.ActiveSheet.Cells(e.Row, e.Column).Font.Name)
-            objFONTSTYLE.cboText.Text = CInt(vS1.ActiveSheet.Cells(e.Row, e.Column).Font.Style)
-            objFONTSORT.cboText.Text = CInt(vS1.ActiveSheet.Cells(e.Row, e.Column).HorizontalAlignment)
+            objFONTSTYLE.cboText.Text = vS1.ActiveSheet.Cells(e.Row, e.Column).Font.Style.ToString
+            objFONTSORT.cboText.Text = vS1.ActiveSheet.Cells(e.Row, e.Column).HorizontalAlignment.ToString
             objFONTTYPE.cboText.Text = vS1.ActiveSheet.Cells(e.Row, e.Column).CellType.ToString
             objWIDTH.Data = vS1.ActiveSheet.Columns(e.Column, e.Column).Width
 

@@ -415,7 +415,7 @@ Public Class P_RPT_KNIT_RUNNING_WEIGHT_MANAGEMENT
                         vS1.Sheets(vS1.ActiveSheetIndex).AddSpanCell(k, 0, 1, 9)
                     End If
 
-                    setData(vS1, 8, k, " ", , False)
+                    If Param_Arr(6) <> "1" Then setData(vS1, 8, k, " ", , False)
                 End If
 
                 GstrP13 = Trim(DR1(g + 1))

@@ -320,9 +320,10 @@ Public Class P_TEST_REPORT
 
                     If CStr(k) = rowData("KCHK") Then
                         ' A defect row is placed only when its KCHK equals the column code. It
-                        ' lands at srow + RLNO - 1 (srow is 13 here), and its GCHK is also summed
-                        ' for the total row.
-                        setData(vS1, c, srow + CInt(rowData("RLNO")) - 1, rowData("GCHK"))
+                        ' lands on line RLNO's row (srow is 13 here; each 24 lines are followed by
+                        ' the block's total and defect rows), and its GCHK is also summed for the
+                        ' total row.
+                        setData(vS1, c, srow + CInt(rowData("RLNO")) - 1 + 2 * ((CInt(rowData("RLNO")) - 1) \ 24), rowData("GCHK"))
                         cData(c - 5) += rowData("GCHK")
                     End If
                     k = 0

@@ -401,7 +401,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
                 If STR_REMK <> "" Then
                     NR = STARTROW
                     vS1.ActiveSheet.AddSpanCell(NR + 1, 0, 5, vS1.ActiveSheet.ColumnCount)
-                    Call setData(vS1, 1, NR + 1, STR_REMK)
+                    Call setData(vS1, 0, NR + 1, STR_REMK)
                 End If
 
                 Call MsgBoxEx("[조건]을 만족하는 [자료]가 없습니다.", MsgBoxStyle.OkOnly)
@@ -625,7 +625,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
             vS1.Sheets(vS1.ActiveSheetIndex).AddSpanCell(NR, 0, 1, 7)
             STOT_DISPLAY01(NR, Sum_QTY_C)
             Call setData(vS1, 0, NR, "원사")
-            Call setData(vS1, 0, NR, "원사계")
+            Call setData(vS1, 0, NR, PRED + "원사계")
             If (NR > 4) And ((NR - 4 + 1) Mod 38 = 0) Then
                 hgap = ""
                 If igubun2 Mod 2 = 0 Then
@@ -682,7 +682,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
             '--------------------------------------------------------------------------------------
             vS1.ActiveSheet.AddSpanCell(NR + 1, 0, 5, vS1.ActiveSheet.ColumnCount)
             ' STR_REMK is built in DATA_SEARCH01, so this section must run after it.
-            Call setData(vS1, 1, NR, STR_REMK)
+            Call setData(vS1, 0, NR + 1, STR_REMK)
 
             vS1.ResumeLayout(True)
 

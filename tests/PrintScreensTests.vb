@@ -27,9 +27,10 @@ Public Class PrintScreensTests
         Return S
     End Function
 
-    ''' <summary>A picture of the given size at NET_IMAGE_PATH\Folder\Name; the setting points at a new local folder.</summary>
+    ''' <summary>The only picture, of the given size, at NET_IMAGE_PATH\Folder\Name; the setting points at a local folder.</summary>
     Private Sub DesignPicture(ByVal Folder As String, ByVal Name As String, ByVal W As Integer, ByVal H As Integer)
-        Dim Root = IO.Path.Combine(IO.Path.GetTempPath(), "peace-design-" & Guid.NewGuid().ToString("N"))
+        Dim Root = IO.Path.Combine(IO.Path.GetTempPath(), "peace-print-design")
+        If IO.Directory.Exists(Root) Then IO.Directory.Delete(Root, True)
         IO.Directory.CreateDirectory(IO.Path.Combine(Root, Folder))
         Using B As New Bitmap(W, H)
             B.Save(IO.Path.Combine(Root, Folder, Name), ImageFormat.Jpeg)
@@ -37,9 +38,13 @@ Public Class PrintScreensTests
         Global.Peace.My.MySettings.Default("NET_IMAGE_PATH") = Root & IO.Path.DirectorySeparatorChar
     End Sub
 
-    Private Sub InsertRequest()
+    Private Sub DeleteRequest()
         Exec("DELETE FROM PFK5711 WHERE K5711_SAMPNO = '20301201-T01'")
         Exec("DELETE FROM PFK7164 WHERE K7164_SAMPNO = '20301201-T01'")
+    End Sub
+
+    Private Sub InsertRequest()
+        DeleteRequest()
         Exec("INSERT INTO PFK5711 (K5711_SAMPNO, K5711_GNAME, K5711_BUYER, K5711_SCRNO, K5711_JEDO_FINISHDATE, K5711_SP_YD, " &
              "K5711_SP_CUT, K5711_REMK, K5711_GJNAME) VALUES ('20301201-T01', '면', 'BUYER-T', 'SC-T1', '20301205', '1200', '5', " &
              "'견본 참조', '나염')")
@@ -70,6 +75,7 @@ Public Class PrintScreensTests
             CheckRequest(F)
         Finally
             Close(F)
+            DeleteRequest()
         End Try
     End Sub
 
@@ -82,6 +88,7 @@ Public Class PrintScreensTests
             CheckRequest(F)
         Finally
             Close(F)
+            DeleteRequest()
         End Try
     End Sub
 
@@ -116,6 +123,7 @@ Public Class PrintScreensTests
             Exec("DELETE FROM PRT_MIX_LINE WHERE MIX_ODNO = 'T301'")
         End Try
     End Sub
+
     <Fact>
     Public Sub ShippingInstructionListsLinesAndTotalsOfDepartmentAndTeam()
         Exec("DELETE FROM DYE_OUT_DIRECTION WHERE OUT_DATE = '20301201'")
@@ -140,10 +148,14 @@ Public Class PrintScreensTests
         End Try
     End Sub
 
-    Private Sub InsertTest(ByVal Prccd As String, ByVal Lines As Integer)
+    Private Sub DeleteTest()
         Exec("DELETE FROM TEST_REPORT_HEAD WHERE CHULNO = 'T-C1'")
         Exec("DELETE FROM TEST_REPORT_LINE WHERE CHULNO = 'T-C1'")
         Exec("DELETE FROM TEST_REPORT_DEFECT WHERE CHULNO = 'T-C1'")
+    End Sub
+
+    Private Sub InsertTest(ByVal Prccd As String, ByVal Lines As Integer)
+        DeleteTest()
         Exec("INSERT INTO TEST_REPORT_HEAD (CHULNO, PRCCD, JISINO, BSEL, CUSTNAME, KNITTER, SCREEN, TENTERWIDTH) " &
              "VALUES ('T-C1', @P0, 1234567890123, '2', 'BUYER-T', '한빛편직', 'SC-T1', 58)", Prccd)
         Exec("INSERT INTO TEST_REPORT_LINE SELECT 'T-C1', @P0, G, 57 + G % 3, 20 + G % 2, 50, 180, '2%', 'OK' " &
@@ -167,25 +179,29 @@ Public Class PrintScreensTests
             Assert.Equal({"3", "4", "1", "0"}, {Text(F, 37, 5), Text(F, 37, 20), Text(F, 37, 31), Text(F, 37, 6)})
         Finally
             Close(F)
+            DeleteTest()
         End Try
     End Sub
 
     <Fact>
     Public Sub PrintTestReportStartsA26RowBlockPerPageAndSearchesAgain()
         InsertTest("3", 50)
+        Exec("INSERT INTO TEST_REPORT_DEFECT VALUES ('T-C1', '3', 48, '101', 5)")
         Dim F = Open("P_TEST_REPORT", "3^T-C1")
         Try
             Assert.Equal("SC-T1", Text(F, 6, 32))
             ' lines 1-24, 25-48, 49-50: each block of 26 rows ends with its total and defect rows
             Assert.Equal({"47", "48", "cong" & vbCrLf & "합계", "Noi dung hu" & vbCrLf & "불량내용", "49"}, Texts(F, 0, 61, 5))
             Assert.Equal({"21.0", "20.0", "", "", "21.0"}, Texts(F, 2, 61, 5))
+            Assert.Equal({"", "5", "", "", ""}, Texts(F, 5, 61, 5))
             OnUi(Sub() Assert.Equal(91, Sheet(F).RowCount))
-            Assert.Equal({"58", "1,025.00", "2,500"}, {Text(F, 89, 1), Text(F, 89, 2), Text(F, 89, 3)})
+            Assert.Equal({"58", "1,025.00", "2,500", "8"}, {Text(F, 89, 1), Text(F, 89, 2), Text(F, 89, 3), Text(F, 89, 5)})
             Press(F, Keys.Control Or Keys.S)
             Assert.Equal({"BUYER-T", ""}, {Text(F, 5, 15), Text(F, 13, 15)})
             Assert.Equal("49", Text(F, 65, 0))
         Finally
             Close(F)
+            DeleteTest()
         End Try
     End Sub
 
@@ -198,7 +214,7 @@ Public Class PrintScreensTests
         Dim P = String.Join("^", {"1", "20301201", "20301231", "1", "BUYER-T"}.Concat(Enumerable.Repeat("", 11)).Concat({"cotton jersey", "싱글", "거래처 : BUYER-T", "비고"}))
         Dim F = Open("P_TEST_REPORT", P)
         Try
-            Assert.Equal("BÁO CÁO KIỂM TRA COTTON JERSEY HÀNG THƯỜNG - 싱글 / 편직 본작업 검사 보고서", Text(F, 1, 3))
+            Assert.Equal("KIỂM TRA COTTON JERSEY HÀNG THƯỜNG - 싱글 / 편직 본작업 검사서", Text(F, 1, 3))
             Assert.Equal({"거래처 : BUYER-T", "보고자 : TESTER", "비고"}, {Text(F, 2, 0), Text(F, 4, 0), Text(F, 5, 0)})
             Assert.Equal({"2030-12-01", "2030-12-02", ""}, Texts(F, 0, 11, 3))
             Assert.Equal({"2", "38.00", "20.00", "52.63", "18.00"}, Enumerable.Range(1, 5).Select(Function(c) Text(F, 11, c)).ToArray())

@@ -243,7 +243,7 @@ Namespace FarPoint.Win.Spread
                 Using b As New SolidBrush(sheet.GrayAreaBackColor)
                     g.FillRectangle(b, New Rectangle(m_Data.X - m_HeaderW, m_Data.Y - m_HeaderH, m_Data.Width + m_HeaderW, m_Data.Height + m_HeaderH))
                 End Using
-                Dim o As New RenderOptions With {.ShowSelection = True}
+                Dim o As New RenderOptions With {.ShowSelection = Focused OrElse RetainSelectionBlockValue}
                 Dim state As Drawing2D.GraphicsState = g.Save()
                 g.SetClip(m_Data)
                 Using b As New SolidBrush(If(sheet.DefaultStyle.BackColorValue, SystemColors.Window))

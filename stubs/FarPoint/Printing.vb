@@ -28,7 +28,8 @@ Namespace FarPoint.Win.Spread
                     Using dlg As New PrintPreviewDialog()
                         dlg.Document = doc
                         dlg.UseAntiAlias = True
-                        dlg.WindowState = FormWindowState.Maximized
+                        dlg.StartPosition = FormStartPosition.Manual
+                        dlg.Bounds = Screen.FromControl(Me).WorkingArea
                         dlg.ShowDialog(owner)
                     End Using
                     ' A preview alone ends here; with a print dialog the pages are printed after it.

@@ -318,14 +318,14 @@ Namespace FarPoint.Win.Spread
                         lay.Width = textW
                     End If
                 End If
-                lineH += 3
-                If lineH > lay.Height Then
-                    Select Case sf.LineAlignment
-                        Case StringAlignment.Center : lay.Y -= (lineH - lay.Height) / 2
-                        Case StringAlignment.Far : lay.Y -= lineH - lay.Height
-                    End Select
-                    lay.Height = lineH
-                End If
+                ' The text's top is placed here; Mono's own vertical placement is off for lines
+                ' taller than the cell.
+                Select Case sf.LineAlignment
+                    Case StringAlignment.Center : lay.Y = r.Y + (r.Height - lineH) / 2
+                    Case StringAlignment.Far : lay.Y = r.Bottom - lineH
+                End Select
+                sf.LineAlignment = StringAlignment.Near
+                lay.Height = lineH + 3
                 Using b As New SolidBrush(a.ForeColor)
                     g.DrawString(text, font, b, lay, sf)
                 End Using
