@@ -1,13 +1,15 @@
 # Services the program needs, for bash scripts to source:
 #   services_up    PostgreSQL 15 (Debian's postgresql) with the database `peace`, stubs/SqlServer/tsql.sql and
 #                  db/*.sql loaded, and the SQL Server stand-in on 127.0.0.1:${PEACE_PORT:-14330}
+#                  and CUPS with cups-pdf as the default printer (a print ends as a PDF in ~/PDF)
 #   services_down  stops what services_up started in this shell, nothing else
-# Works as root without standard input (CI). Needs: apt-get install -y postgresql; the dotnet SDK.
+# Works as root without standard input (CI). Needs: apt-get install -y postgresql cups cups-pdf; the dotnet SDK.
 
 PEACE_ROOT="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PEACE_PORT="${PEACE_PORT:-14330}"
 PEACE_STARTED_PG="${PEACE_STARTED_PG:-}"
 PEACE_STANDIN_PID="${PEACE_STANDIN_PID:-}"
+PEACE_STARTED_CUPS="${PEACE_STARTED_CUPS:-}"
 PEACE_SQLSERVER_LOG="${TMPDIR:-/tmp}/peace-sqlserver-$PEACE_PORT.log"
 
 _peace_listening() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
@@ -15,6 +17,15 @@ _peace_listening() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
 _peace_psql() { PGPASSWORD=postgres PGOPTIONS='--client-min-messages=warning' psql -h 127.0.0.1 -U postgres -v ON_ERROR_STOP=1 -qAt "$@" </dev/null; }
 
 services_up() {
+    # the PDF printer
+    if ! lpstat -r 2>/dev/null | grep -q "is running"; then
+        cupsd || return 1
+        PEACE_STARTED_CUPS=1
+        for i in $(seq 60); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.5; done
+    fi
+    if ! lpstat -d 2>/dev/null | grep -q ': PDF$'; then
+        lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null && lpadmin -d PDF || return 1
+    fi
     # PostgreSQL
     if ! pg_ctlcluster 15 main status >/dev/null 2>&1; then
         pg_ctlcluster 15 main start || return 1
@@ -59,4 +70,6 @@ services_down() {
     PEACE_STANDIN_PID=
     if [ -n "$PEACE_STARTED_PG" ]; then pg_ctlcluster 15 main stop; fi
     PEACE_STARTED_PG=
+    if [ -n "$PEACE_STARTED_CUPS" ]; then pkill -x cupsd; fi
+    PEACE_STARTED_CUPS=
 }

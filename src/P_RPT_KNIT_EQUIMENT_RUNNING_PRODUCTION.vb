@@ -1049,7 +1049,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION
             With pi
                 .ZoomFactor = 1.0
                 .FirstPageNumber = 1 '시작페이지번호
-                .PrintType = FarPoint.Win.Spread.PrintType.CurrentPage
+                .PrintType = FarPoint.Win.Spread.PrintType.All
                 .PageOrder = FarPoint.Win.Spread.PrintPageOrder.OverThenDown
                 .BestFitCols = False
                 .BestFitRows = False

@@ -477,7 +477,7 @@ Public Class P_RPT_KNIT_EQUIMENT_STOP_REASON
             With pi
                 .ZoomFactor = 1.0F
                 .FirstPageNumber = 1            'Page
-                .PrintType = FarPoint.Win.Spread.PrintType.CurrentPage
+                .PrintType = FarPoint.Win.Spread.PrintType.All
                 .PageOrder = FarPoint.Win.Spread.PrintPageOrder.OverThenDown
                 .BestFitCols = False
                 .BestFitRows = False

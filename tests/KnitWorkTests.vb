@@ -3,10 +3,10 @@
 ''' against target, the same with adjustments, the daily targets and the shortfall reasons.
 ''' </summary>
 Public Class KnitWorkTests
-    Private Sub InsertWork()
-        Exec("DELETE FROM MK_MACH_WORK WHERE MACH_CODE IN ('KW1', 'KW2')")
-        Exec("DELETE FROM MK_MACH WHERE MACH_CODE IN ('KW1', 'KW2')")
-        Exec("DELETE FROM MK_TEXTILE_GROUP WHERE TG_CODE IN ('KW1', 'KW2')")
+    Implements IDisposable
+
+    Public Sub New()
+        Dispose()
         Exec("INSERT INTO MK_TEXTILE_GROUP (TG_CODE, TG_NAME) VALUES ('KW1', '싱글'), ('KW2', '후라이스')")
         Exec("INSERT INTO MK_MACH (MACH_CODE, MACH_NAME, FT_CODE, FT_NAME, COM_NAME, MACH_FEEDER, CHIM_SU) VALUES " &
              "('KW1', '1호기', 'W7', '생산7과', 'MAYER', 96, 2640), ('KW2', '2호기', 'W7', '생산7과', 'FUKUHARA', 90, 2400)")
@@ -15,6 +15,12 @@ Public Class KnitWorkTests
              "('20261201', 'KW1', 'A', '1', '김철수', 'KW1', 'ST-1', 27, 500, 90, 400, 1000, ''), " &
              "('20261202', 'KW1', 'A', '1', '김철수', 'KW1', 'ST-1', 27, 500, 90, 460, 1000, ''), " &
              "('20261202', 'KW2', 'B', '1', '이영희', 'KW2', 'ST-2', 25, 300, 100, 280, 1500, '바늘교체')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Exec("DELETE FROM MK_MACH_WORK WHERE MACH_CODE IN ('KW1', 'KW2')")
+        Exec("DELETE FROM MK_MACH WHERE MACH_CODE IN ('KW1', 'KW2')")
+        Exec("DELETE FROM MK_TEXTILE_GROUP WHERE TG_CODE IN ('KW1', 'KW2')")
     End Sub
 
     Private Function Cell(ByVal F As Form, ByVal Row As Integer, ByVal Col As Integer) As String
@@ -35,7 +41,6 @@ Public Class KnitWorkTests
 
     <Fact>
     Public Sub RunningProductionShowsDayAndMonthBySectionWithTotals()
-        InsertWork()
         Dim F = Open("P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION", "20261202^W7^^1^1^^^2^TESTER")
         Try
             Assert.Equal("본작업 자체 A조.B조 생산7과 가동 과별 일생산량.일생산금", Cell(F, 9, 4))
@@ -65,7 +70,6 @@ Public Class KnitWorkTests
 
     <Fact>
     Public Sub JojungShowsQuantityAdjustmentByItem()
-        InsertWork()
         Dim F = Open("P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG", "20261202^W7^^1^2^^1^4^TESTER")
         Try
             ' 싱글 | 생산7과 | 1호기, 계, 소계, 후라이스 | 생산7과 | 2호기, 계, 소계, 합계
@@ -82,7 +86,6 @@ Public Class KnitWorkTests
 
     <Fact>
     Public Sub RunningGoalShowsTargetsByPerson()
-        InsertWork()
         Dim F = Open("P_RPT_KNIT_RUNNING_GOAL", "20261202^W7^^1^3^^^1^TESTER")
         Try
             Assert.Equal("본작업 자체 A조.B조 생산7과 가동 개인별호기 일목표량.일목표금", Cell(F, 9, 4))
@@ -98,7 +101,6 @@ Public Class KnitWorkTests
 
     <Fact>
     Public Sub FallShortReasonShowsBothShiftsWithReasons()
-        InsertWork()
         Dim F = Open("P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON", "20261202^W7^^1^1^^^5^TESTER")
         Try
             ' COVER layout: the shift in column 3; 생산7과 | 싱글 | 1호기, 계, 후라이스 | 2호기, 계, 소계, 합계

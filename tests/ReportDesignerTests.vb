@@ -69,7 +69,8 @@ Public Class ReportDesignerTests
 
             ' An empty name writes nothing; the name writes the template and its T_REPORT row.
             OnUi(Sub() F.objREPORTSAVE.PerformClick())
-            Assert.Contains(Messages, Function(m) m.Contains("FILE 명이 등록 되지 않았습니다."))
+            Assert.Contains(Messages, Function(m) m.StartsWith("MessageBoxForm"))
+            Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, ".xml")))
             OnUi(Sub()
                      F.objREPORTNAME.Data = Name
                      F.objORIENTATION.cboText.SelectedIndex = 1

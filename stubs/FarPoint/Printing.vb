@@ -286,6 +286,11 @@ Namespace FarPoint.Win.Spread
 
         Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)
             m_Plan = PrintPlan.Make(m_Sheet, m_Info, Paper(), New Boolean() {Landscape})
+            If m_Info.PrintType = PrintType.CurrentPage Then
+                ' The current page is the one that holds the active cell (past the repeated rows).
+                Dim current As PrintedPage = m_Plan.Pages.FirstOrDefault(Function(pg) pg.Rows.Index.Skip(pg.RepeatCount).Contains(m_Sheet.ActiveRowIndex) AndAlso pg.Cols.Index.Contains(m_Sheet.ActiveColumnIndex))
+                If current IsNot Nothing Then m_Plan.Pages.RemoveAll(Function(pg) pg IsNot current)
+            End If
             m_Page = 0
             MyBase.OnBeginPrint(e)
         End Sub
