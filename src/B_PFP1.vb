@@ -229,7 +229,7 @@ Public Class B_PFP1
                 .ColEnd = objSPRD.ActiveSheet.Models.Selection.LeadColumn
                 .RowStart = objSPRD.ActiveSheet.Models.Selection.AnchorRow
                 .RowEnd = objSPRD.ActiveSheet.Models.Selection.LeadRow
-                .PrintType = PrintType.All
+                .PrintType = PrintType.CellRange
                 ' Spread header codes set the font, size and style, then /c centers the title and
                 ' /n ends the line.
                 .Header = "/fn" & Chr(34) & "굴림" & Chr(34) & "/fz" & Chr(34) & "14.25" & Chr(34) & "/fb1/fi0/fu0/fk0/c" & Me.Text & "/n"

@@ -96,11 +96,11 @@ Public Class H_CUSTOMER
         Else
             If sender.Equals(vS1) Then
                 ' A double-click on a data row confirms it. A double-click on the header (row -1)
-                ' re-runs the search with Head_No 1 for column 2 and 2 otherwise.
+                ' re-runs the search with Head_No 1 (by code) for column 0 and 2 (by name) otherwise.
                 If e.Row <> -1 Then
                     btnBR1.PerformClick()
                 End If
-                If e.Column = 2 Then
+                If e.Column = 0 Then
                     W1_Head = 1
                 Else
                     W1_Head = 2

@@ -87,9 +87,9 @@ Public Class H_FABRIC
                     btnBR1.PerformClick()
                 End If
 
-                ' A header double-click on column 2 picks sort value 1, and any other column picks
-                ' 2.
-                If e.Column = 2 Then W1_Head = 1 Else W1_Head = 2
+                ' A header double-click on column 0 (code) picks sort value 1, and any other column
+                ' picks 2 (name).
+                If e.Column = 0 Then W1_Head = 1 Else W1_Head = 2
                 DATA_SEARCH01(W1_Head) : vS1.Focus() : Exit Sub
             End If
         End If

@@ -5,7 +5,7 @@ Imports NPOI.SS.Util
 
 ''' <summary>
 ''' The grid stand-in's Excel files and printing: a workbook read into sheets, a sheet written to .xls, and
-''' a tall sheet printed on as many pages as its rows need. (P_REPORT's import, cell clicks and reopening are
+''' a tall sheet printed on as many pages as its rows need, or on the active cell's page alone. (P_REPORT's import, cell clicks and reopening are
 ''' in ReportDesignerTests.)
 ''' </summary>
 Public Class FarPointViewTests
@@ -106,5 +106,43 @@ Public Class FarPointViewTests
                  End Using
              End Sub)
         Assert.Equal({4, 5}, Pages)
+    End Sub
+
+    <Fact>
+    Public Sub CurrentPagePrintsOnlyThePageOfTheActiveCell()
+        ' 12 columns of 100 pixels make two pages across, rows 0-1 repeat, three pages down: the active
+        ' cell on the second page down, second across, is the fourth page of the whole sheet.
+        Dim Paper = New PrinterSettings().DefaultPageSettings.PaperSize
+        Dim PerPage = CInt(Math.Max(Paper.Width, Paper.Height) * 0.96) \ 20
+        Dim Printed As New List(Of PreviewPageInfo())
+        OnUi(Sub()
+                 Dim S As New SheetView With {.RowCount = PerPage * 3 - 10, .ColumnCount = 12}
+                 S.SetRowHeight(-1, 20)
+                 For C = 0 To 11
+                     S.Columns(C).Width = 100
+                     For R = 0 To S.RowCount - 1
+                         S.SetValue(R, C, R * 100 + C)
+                     Next
+                 Next
+                 S.SetActiveCell(PerPage + 5, 10)
+                 Using V As New FpSpread()
+                     V.Sheets.AddRange({S})
+                     For Each Kind In {PrintType.All, PrintType.CurrentPage}
+                         S.PrintInfo = New PrintInfo With {.Orientation = FarPoint.Win.Spread.PrintOrientation.Portrait, .RepeatRowEnd = 1, .PrintType = Kind}
+                         Dim Counter As New PreviewPrintController()
+                         V.PagePrintController = Counter
+                         V.PrintSheet(0)
+                         Printed.Add(Counter.GetPreviewPageInfo())
+                     Next
+                 End Using
+             End Sub)
+        Assert.Equal({6, 1}, {Printed(0).Length, Printed(1).Length})
+        Dim Png = Function(P As PreviewPageInfo)
+                      Using Ms As New IO.MemoryStream()
+                          P.Image.Save(Ms, System.Drawing.Imaging.ImageFormat.Png)
+                          Return Ms.ToArray()
+                      End Using
+                  End Function
+        Assert.Equal(Png(Printed(0)(3)), Png(Printed(1)(0)))
     End Sub
 End Class
