@@ -5,8 +5,8 @@ Imports NPOI.SS.Util
 
 ''' <summary>
 ''' The grid stand-in's Excel files and printing: a workbook read into sheets, a sheet written to .xls, and
-''' a tall sheet printed on as many pages as its rows need, or on the active cell's page alone. (P_REPORT's import, cell clicks and reopening are
-''' in ReportDesignerTests.)
+''' a tall sheet printed on as many pages as its rows need, or on the active cell's page alone. (P_REPORT's
+''' import, cell clicks and reopening are in ReportDesignerTests.)
 ''' </summary>
 Public Class FarPointViewTests
 

@@ -21,6 +21,14 @@ Namespace My
             If Me.MainForm Is Nothing Then End
         End Sub
 
+        Protected Overrides Sub OnRun()
+            Try
+                MyBase.OnRun()
+            Catch ex As ObjectDisposedException
+                ' A screen that finds no rows ends the program from its Load (Application.Exit).
+            End Try
+        End Sub
+
         Private Sub MyApplication_Shutdown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shutdown
             If Pipe IsNot Nothing Then Console.Out.WriteLine(Pipe.RetValue)
         End Sub
