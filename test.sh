@@ -9,4 +9,9 @@ services_up || exit 1
 trap services_down EXIT
 export MONO_IOMAP=all LANG=ko_KR.UTF-8
 cd tests/bin/Debug
-xvfb-run -a -s "-screen 0 1400x1000x24" mono xunit.console.exe Peace.Tests.dll -noappdomain -parallel none "$@"
+out=$(mktemp)
+xvfb-run -a -s "-screen 0 1400x1000x24" mono xunit.console.exe Peace.Tests.dll -noappdomain -parallel none "$@" | tee "$out"
+rc=${PIPESTATUS[0]}
+tr -d , < "$out" | awk '$2 == "Total:" { print $3 - $5 - $7 - $9 " passed, " $5 + $7 " failed, " $9 " skipped" }'
+rm -f "$out"
+exit $rc

@@ -10,3 +10,6 @@ CREATE TABLE IF NOT EXISTS T_REPORT (
     CENTERING     int,
     SELECTION     int
 );
+-- P_REPORT keeps one row per report name (it deletes the old row before it inserts); the rows that
+-- db/ ships are inserted only where no row of that name exists, so a reload keeps what P_REPORT saved.
+CREATE UNIQUE INDEX IF NOT EXISTS T_REPORT_REPORT_NAME ON T_REPORT (REPORT_NAME);
