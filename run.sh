@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 [ -f src/bin/Debug/Peace.exe ] || ./build.sh || exit 1
 source ./services.sh
 services_up || exit 1
-export MONO_IOMAP=all LANG=ko_KR.UTF-8
+export MONO_IOMAP=all LANG=ko_KR.UTF-8 FONTCONFIG_FILE="$PWD/fonts.conf"
 # The design pictures come from a local folder, not from the address the program names by default.
 sed -i "s|<value>.*</value>|<value>${PEACE_DESIGN_DIR:-$PWD/design/}</value>|" src/bin/Debug/Peace.exe.config
 exec mono src/bin/Debug/Peace.exe "SER=127.0.0.1,${PEACE_PORT:-14330}" DBS=JWDB_VIET IDS=sa PWS=sa NAM=TESTER SAN=TEST01 "$@"

@@ -7,7 +7,7 @@ cd "$(dirname "$0")"
 source ./services.sh
 services_up || exit 1
 trap services_down EXIT
-export MONO_IOMAP=all LANG=ko_KR.UTF-8
+export MONO_IOMAP=all LANG=ko_KR.UTF-8 FONTCONFIG_FILE="$PWD/fonts.conf"
 cd tests/bin/Debug
 out=$(mktemp)
 xvfb-run -a -s "-screen 0 1400x1000x24" mono xunit.console.exe Peace.Tests.dll -noappdomain -parallel none "$@" | tee "$out"

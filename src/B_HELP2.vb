@@ -14,6 +14,10 @@ Public Class B_HELP2
     Public Sub New()
         MyBase.New()
 
+        ' Layout is held until Load: Mono auto-scales at the end of this InitializeComponent and again
+        ' after the subclass's, which sets AutoScaleDimensions anew, so the sizes only this base sets
+        ' were scaled twice. Resumed once at Load, every size is scaled once, as on .NET.
+        Me.SuspendLayout()
         '이 호출은 디자이너에 필요합니다.
         InitializeComponent()
         '툴팁설정
@@ -31,6 +35,11 @@ Public Class B_HELP2
         ' clicking it.
         Me.CancelButton = btnBR2
 
+    End Sub
+
+    Protected Overrides Sub OnLoad(e As System.EventArgs)
+        Me.ResumeLayout(False)
+        MyBase.OnLoad(e)
     End Sub
 
     Private Sub btnBR2_Click(sender As System.Object, e As System.EventArgs) Handles btnBR2.Click

@@ -47,6 +47,8 @@ Public Class LookupTests
         Exec("INSERT INTO PFK7101 (K7101_GCODE, K7101_GNAME) VALUES ('970001', 'Zeta룩업'), ('970002', '나래룩업'), ('970003', '가람룩업')")
         Dim F = Open("H_CUSTOMER")
         Try
+            ' The 선택/닫기 panel lies inside the dialog (the base form scales its sizes once).
+            OnUi(Sub() Assert.InRange(F.Controls.Find("pnlBottom", True)(0).Bottom, 0, F.ClientSize.Height))
             Search(F, "룩업")
             Assert.Equal({"Zeta룩업", "가람룩업", "나래룩업"}, Column(F, 1))
             OnUi(Sub() Mouse(Grid(F, "vS1"), "OnMouseDoubleClick", -1, 0))
