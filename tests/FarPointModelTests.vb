@@ -25,9 +25,12 @@ Public Class FarPointModelTests
         Assert.Equal(3, s.GetSpanCell(4, 1).RowCount)
         s.RemoveRows(4, 2)              ' two of its three rows go
         Assert.Equal(1, s.GetSpanCell(4, 2).RowCount)
-        s.AddSpanCell(4, 2, 1, 2)       ' an overlapping span replaces it
-        Assert.Null(s.GetSpanCell(4, 1))
-        Assert.Equal(2, s.GetSpanCell(4, 3).ColumnCount)
+        s.AddSpanCell(4, 2, 1, 2)       ' a span inside it is refused, and so is one across its edge
+        s.AddSpanCell(3, 3, 2, 2)
+        Assert.Equal(3, s.GetSpanCell(4, 2).ColumnCount)
+        Assert.Null(s.GetSpanCell(3, 3))
+        s.AddSpanCell(4, 0, 2, 5)       ' one that covers it whole takes its place
+        Assert.Equal(5, s.GetSpanCell(4, 3).ColumnCount)
 
         For Each r In {0, 1, 2, 3}
             s.SetValue(r, 0, If(r < 3, "A", "B"))

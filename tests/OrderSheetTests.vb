@@ -104,6 +104,7 @@ Public Class OrderSheetTests
                          {Text(F, 0, 0), Text(F, 0, 3), Text(F, 4, 2), Text(F, 4, 16), Text(F, 10, 2), Text(F, 11, 2)})
             Assert.Equal({"NAVY", "GREY", "", "NAVY", "", ""}, Texts(F, 3, 15, 6))
             Assert.Equal({"소 계", "소계", "전체 합계"}, {Text(F, 17, 1), Text(F, 19, 1), Text(F, 20, 0)})
+            OnUi(Sub() Assert.Equal(6, DirectCast(F.Controls.Find("vS1", True)(0), FarPoint.Win.Spread.FpSpread).ActiveSheet.GetSpanCell(17, 1).ColumnCount))
             Assert.Equal({"1,000.00", "500.00", "1,500.00", "20.00", "20.00", "1,520.00"}, Texts(F, 13, 15, 6))
             Assert.Equal({"1,500.00", "750.00", "2,250.00", "40.00", "40.00", "2,290.00"}, Texts(F, 16, 15, 6))
             Assert.Equal("비  고    " & vbCrLf & "몸판 주의", Text(F, 21, 0))

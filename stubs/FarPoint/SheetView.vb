@@ -434,9 +434,14 @@ Namespace FarPoint.Win.Spread
 #End Region
 
 #Region "Spans and merging"
-        ''' <summary>Joins rowCount x columnCount cells from (row, column) into one; spans it overlaps go.</summary>
+        ''' <summary>Joins rowCount x columnCount cells from (row, column) into one, in place of the spans
+        ''' it covers whole; a span it would cut into (lying inside it or across its edge) stays, and the
+        ''' new one is not added.</summary>
         Public Sub AddSpanCell(ByVal row As Integer, ByVal column As Integer, ByVal rowCount As Integer, ByVal columnCount As Integer)
             Dim n As New CellRange(row, column, Math.Max(rowCount, 1), Math.Max(columnCount, 1))
+            For Each s As CellRange In Spans
+                If s.Intersects(n) AndAlso Not (n.Contains(s.Row, s.Column) AndAlso n.Contains(s.Row + s.RowCount - 1, s.Column + s.ColumnCount - 1)) Then Return
+            Next
             For i As Integer = Spans.Count - 1 To 0 Step -1
                 If Spans(i).Intersects(n) Then Spans.RemoveAt(i)
             Next
