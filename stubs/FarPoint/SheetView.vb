@@ -142,7 +142,7 @@ Namespace FarPoint.Win.Spread
             Set(ByVal value As Integer)
                 If value < 0 Then value = 0
                 RowAxis.SetCount(value)
-                ClipSpans(value, ColAxis.Count)
+                ClipRanges(Spans, value, ColAxis.Count)
                 Selection.Clip(value, ColAxis.Count)
                 If m_ActiveRow >= value Then m_ActiveRow = Math.Max(0, value - 1)
                 Changed()
@@ -161,7 +161,7 @@ Namespace FarPoint.Win.Spread
                     m_ColumnFooter.Area.ShiftColumns(value, -(ColAxis.Count - value))
                 End If
                 ColAxis.SetCount(value)
-                ClipSpans(RowAxis.Count, value)
+                ClipRanges(Spans, RowAxis.Count, value)
                 Selection.Clip(RowAxis.Count, value)
                 If m_ActiveColumn >= value Then m_ActiveColumn = Math.Max(0, value - 1)
                 Changed()
@@ -273,11 +273,12 @@ Namespace FarPoint.Win.Spread
             Changed()
         End Sub
 
-        Private Sub ClipSpans(ByVal rows As Integer, ByVal cols As Integer)
-            For i As Integer = Spans.Count - 1 To 0 Step -1
-                Dim s As CellRange = Spans(i)
+        ''' <summary>Drops the ranges that start past rows x cols and cuts the others back to it.</summary>
+        Friend Shared Sub ClipRanges(ByVal ranges As List(Of CellRange), ByVal rows As Integer, ByVal cols As Integer)
+            For i As Integer = ranges.Count - 1 To 0 Step -1
+                Dim s As CellRange = ranges(i)
                 If s.Row >= rows OrElse s.Column >= cols Then
-                    Spans.RemoveAt(i)
+                    ranges.RemoveAt(i)
                 Else
                     s.RowCount = Math.Min(s.RowCount, rows - s.Row)
                     s.ColumnCount = Math.Min(s.ColumnCount, cols - s.Column)
@@ -903,15 +904,7 @@ Namespace FarPoint.Win.Spread
         End Function
 
         Friend Sub Clip(ByVal rows As Integer, ByVal cols As Integer)
-            For i As Integer = Ranges.Count - 1 To 0 Step -1
-                Dim s As CellRange = Ranges(i)
-                If s.Row >= rows OrElse s.Column >= cols Then
-                    Ranges.RemoveAt(i)
-                Else
-                    s.RowCount = Math.Min(s.RowCount, rows - s.Row)
-                    s.ColumnCount = Math.Min(s.ColumnCount, cols - s.Column)
-                End If
-            Next
+            SheetView.ClipRanges(Ranges, rows, cols)
         End Sub
 
         Public ReadOnly Property AnchorRow() As Integer Implements Model.ISheetSelectionModel.AnchorRow
