@@ -36,8 +36,9 @@ Namespace My
         Friend Shared Function START_FORM(ByVal Args As IEnumerable(Of String), ByRef Pipe As C_Pipe) As Form
             Dim P As ValueType = Pub
             For Each Arg As String In Args
-                Dim F = GetType(T01).GetField(Split(Arg, "=", 2)(0))
-                If F IsNot Nothing And Arg.Contains("=") Then F.SetValue(P, Split(Arg, "=", 2)(1))
+                Dim NV = Split(Arg, "=", 2)
+                Dim F = GetType(T01).GetField(NV(0))
+                If F IsNot Nothing And NV.Length = 2 Then F.SetValue(P, NV(1))
             Next
             Pub = P
 
