@@ -17,8 +17,9 @@ Namespace My
         End Sub
 
         Protected Overrides Sub OnCreateMainForm()
-            Me.MainForm = START_FORM(Me.CommandLineArgs, Pipe)
-            If Me.MainForm Is Nothing Then End
+            Dim F = START_FORM(Me.CommandLineArgs, Pipe)
+            If F Is Nothing Then End
+            Me.MainForm = F
         End Sub
 
         Protected Overrides Sub OnRun()
