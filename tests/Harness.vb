@@ -8,7 +8,7 @@ Imports System.Threading
 Public Module Harness
     Public ReadOnly Port As String = If(Environment.GetEnvironmentVariable("PEACE_PORT"), "14330")
     Public ReadOnly Messages As New List(Of String)
-    ''' <summary>Text of the button to press in the next dialogs; Nothing presses the dialog's AcceptButton.</summary>
+    ''' <summary>Text (or tool tip) of the button to press in the next dialogs; Nothing presses the dialog's AcceptButton, or closes it.</summary>
     Public Answer As String
     Public Pipe As C_Pipe
     Private Ui As Form
@@ -91,8 +91,12 @@ Public Module Harness
             If Not F.Modal OrElse Not F.Visible Then Continue For
             Messages.Add(F.GetType().Name & ": " & Texts(F).Trim())
             Dim B = Buttons(F).FirstOrDefault(Function(x) Answer IsNot Nothing AndAlso x.Text.Contains(Answer))
+            ' A toolbar button (the print preview's printer button) is named by its tool tip.
+            Dim Tool = F.Controls.OfType(Of ToolBar)().SelectMany(Function(x) x.Buttons.Cast(Of ToolBarButton)()).FirstOrDefault(Function(x) Answer IsNot Nothing AndAlso x.ToolTipText = Answer)
             If B IsNot Nothing Then
                 B.PerformClick()
+            ElseIf Tool IsNot Nothing Then
+                GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tool.Parent, {New ToolBarButtonClickEventArgs(Tool)})
             ElseIf F.AcceptButton IsNot Nothing Then
                 F.AcceptButton.PerformClick()
             Else

@@ -65,20 +65,31 @@ Public Class ToolbarTests
                          Cells(Files(0), "A1", "E3", "A10", "E10", "E11", "N12", "O12", "R12"))
             Assert.Contains(Messages, Function(m) m.Contains("저장되었습니다."))
 
-            ' The selection preview prints the cells from the selection's anchor to its lead.
+            ' The selection preview prints the cells from the selection's anchor to its lead, from the
+            ' preview's printer button, with no print dialog; its Close prints nothing.
             Dim Info As FarPoint.Win.Spread.PrintInfo = Nothing
+            Dim Pages As Integer() = {0, 0}
             OnUi(Sub()
                      Dim G = DirectCast(F.objPRT, FarPoint.Win.Spread.FpSpread)
                      For Each Step1 In {Tuple.Create("OnMouseDown", 7, 13), Tuple.Create("OnMouseMove", 9, 17), Tuple.Create("OnMouseUp", 9, 17)}
                          Dim R = G.CellBounds(Step1.Item2, Step1.Item3)
                          GetType(Control).GetMethod(Step1.Item1, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(G, {New MouseEventArgs(MouseButtons.Left, 1, R.X + 3, R.Y + 3, 0)})
                      Next
-                     F.tsbSub12.PerformClick()
+                     For K = 0 To 1
+                         Dim Counter As New Drawing.Printing.PreviewPrintController()
+                         G.PagePrintController = Counter
+                         Answer = If(K = 0, "Print", Nothing)
+                         F.tsbSub12.PerformClick()
+                         Pages(K) = Counter.GetPreviewPageInfo().Length
+                     Next
                      Info = G.Sheets(0).PrintInfo
                  End Sub)
             Assert.Equal({"CellRange", "13", "17", "7", "9"}, {Info.PrintType.ToString, CStr(Info.ColStart), CStr(Info.ColEnd), CStr(Info.RowStart), CStr(Info.RowEnd)})
+            Assert.Equal({1, 0}, Pages)
             Assert.Contains(Messages, Function(m) m.StartsWith("PrintPreviewDialog"))
+            Assert.DoesNotContain(Messages, Function(m) m.StartsWith("PrintDialog"))
         Finally
+            Answer = Nothing
             Close(F)
             For Each X In Files
                 IO.File.Delete(X)

@@ -3,7 +3,8 @@
 ' (PrintType, ColStart/ColEnd/RowStart/RowEnd, UseMax), orientation, margins, centering, header
 ' and footer with their codes, headers, grid, border and colours, repeated rows, zoom and the
 ' smart print rules (scale, landscape) against SmartPrintPagesWide/Tall, shapes; Preview opens a
-' PrintPreviewDialog, ShowPrintDialog a PrintDialog, and the pages go to the printer.
+' PrintPreviewDialog whose printer button goes on to print, ShowPrintDialog a PrintDialog, and the
+' pages go to the printer.
 '
 ' Page geometry is worked out in sheet pixels (1/96 inch); a page is drawn on the preview's bitmap,
 ' or for the printer on a bitmap of its own that is then printed.
@@ -30,10 +31,10 @@ Namespace FarPoint.Win.Spread
                         dlg.UseAntiAlias = True
                         dlg.StartPosition = FormStartPosition.Manual
                         dlg.Bounds = Screen.FromControl(Me).WorkingArea
-                        dlg.ShowDialog(owner)
+                        JoinPrintButton(dlg)
+                        ' Printing starts from the preview's printer button; Close prints nothing.
+                        If dlg.ShowDialog(owner) <> DialogResult.OK Then Return
                     End Using
-                    ' A preview alone ends here; with a print dialog the pages are printed after it.
-                    If doc.Printed OrElse Not info.ShowPrintDialog Then Return
                 End If
                 If info.ShowPrintDialog Then
                     Using dlg As New PrintDialog()
@@ -46,6 +47,22 @@ Namespace FarPoint.Win.Spread
                 doc.PrintController = If(PagePrintController, New StandardPrintController())
                 doc.Print()
             End Using
+        End Sub
+
+        ''' <summary>Mono's preview only writes a line for its printer button (the toolbar button
+        ''' tagged 0): here that button ends the preview with OK, the others keep their work.</summary>
+        Private Shared Sub JoinPrintButton(ByVal dlg As PrintPreviewDialog)
+            For Each bar As ToolBar In dlg.Controls.OfType(Of ToolBar)()
+                Dim own = DirectCast([Delegate].CreateDelegate(GetType(ToolBarButtonClickEventHandler), dlg, "OnClickToolBarButton", False, False), ToolBarButtonClickEventHandler)
+                If own IsNot Nothing Then RemoveHandler bar.ButtonClick, own
+                AddHandler bar.ButtonClick, Sub(sender As Object, e As ToolBarButtonClickEventArgs)
+                                                If Equals(e.Button.Tag, 0) Then
+                                                    dlg.DialogResult = DialogResult.OK
+                                                ElseIf own IsNot Nothing Then
+                                                    own(sender, e)
+                                                End If
+                                            End Sub
+            Next
         End Sub
     End Class
 
@@ -248,8 +265,6 @@ Namespace FarPoint.Win.Spread
         Private ReadOnly m_Info As PrintInfo
         Private m_Plan As PrintPlan
         Private m_Page As Integer
-        ''' <summary>True once pages went to a printer (not only to a preview).</summary>
-        Friend Printed As Boolean
         Private Const PrintDpi As Integer = 200
 
         Friend Sub New(ByVal sheet As SheetView, ByVal info As PrintInfo)
@@ -303,7 +318,6 @@ Namespace FarPoint.Win.Spread
             Else
                 ' Mono's printer surface misplaces and drops text drawn under a scale: the page is
                 ' drawn on a bitmap, as on screen, and the bitmap printed.
-                Printed = True
                 Using bmp As New Bitmap(CInt(m_Plan.PageW * PrintDpi / 96), CInt(m_Plan.PageH * PrintDpi / 96))
                     bmp.SetResolution(96, 96)
                     Using bg As Graphics = Graphics.FromImage(bmp)
