@@ -60,10 +60,10 @@ Public Class P_OUTPUT_DIRECTION : Inherits Peace.B_PFP1
     End Sub
 
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        ' The header strings are rebuilt by appending, and TOTAL accumulates, so both must be
-        ' reset before a new search. The sheet is cut back to the template rows plus row pROW,
-        ' whose data is cleared while its formatting stays.
-        TOTAL = {0, 0, 0, 0, 0} : xBSEL = "" : xPART = "" : xTEAM = "" : xUSEL = ""
+        ' The header strings are rebuilt by appending, TOTAL accumulates, and srow and count hold
+        ' the page block, so all must be reset before a new search. The sheet is cut back to the
+        ' template rows plus row pROW, whose data is cleared while its formatting stays.
+        TOTAL = {0, 0, 0, 0, 0} : xBSEL = "" : xPART = "" : xTEAM = "" : xUSEL = "" : srow = pROW : count = 0
         vS1.ActiveSheet.RowCount = pROW + 1
         vS1.ActiveSheet.ClearRange(pROW, 0, 1, vS1.ActiveSheet.ColumnCount, True)
         DATA_SEARCH01()

@@ -52,6 +52,34 @@ Public Class FarPointViewTests
     End Sub
 
     <Fact>
+    Public Sub OpenExcelTakesAnXlsxWhoseFillNamesNoPattern()
+        ' Common tools write <patternFill/> with no pattern type: such a fill is no fill.
+        Dim Path = TempFile(".xlsx")
+        Dim Wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
+        Dim Ws = Wb.CreateSheet("양식")
+        Ws.CreateRow(0).CreateCell(0).SetCellValue("편직 일보")
+        Ws.AddMergedRegion(New CellRangeAddress(0, 0, 0, 2))
+        Ws.CreateRow(1).CreateCell(1).SetCellValue(12.5)
+        Wb.GetStylesSource().GetFillAt(0).GetCTFill().GetPatternFill().patternType = Nothing
+        Using Fs As New IO.FileStream(Path, IO.FileMode.Create)
+            Wb.Write(Fs)
+        End Using
+        Try
+            OnUi(Sub()
+                     Using V As New FpSpread()
+                         V.Sheets.AddRange({New SheetView()})
+                         Assert.True(V.OpenExcel(Path))
+                         Dim S = V.Sheets(0)
+                         Assert.Equal({"편직 일보", 12.5}, {S.GetValue(0, 0), S.GetValue(1, 1)})
+                         Assert.Equal(3, S.GetSpanCell(0, 1).ColumnCount)
+                     End Using
+                 End Sub)
+        Finally
+            IO.File.Delete(Path)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SaveExcelWritesValuesSpansAndCustomHeaders()
         Dim Path = TempFile(".xls")
         Try

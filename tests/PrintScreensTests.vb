@@ -148,6 +148,24 @@ Public Class PrintScreensTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ShippingInstructionBreaksMergesAtEach43RowBlockAndSearchesAgain()
+        Exec("DELETE FROM DYE_OUT_DIRECTION WHERE OUT_DATE = '20301201'")
+        Exec("INSERT INTO DYE_OUT_DIRECTION (OUT_DATE, BSEL, PART, TEAM, BUYER, STNO, CNAME, USELNAME, ROLL_QTY, YDS, KG, UNIT_PRICE) " &
+             "SELECT '20301201', '1', '001', '001', 'BUYER-T', 'ST-T', 'C' || G, 'BODY', 1, 10, 1, 1 FROM generate_series(1, 50) G")
+        Dim F = DirectCast(Open("P_OUTPUT_DIRECTION", "20301201^^^^^^001^001^"), P_OUTPUT_DIRECTION)
+        Try
+            ' Rows 7-49 close the first block: its buyers differ from the next block's, so no merge runs across.
+            Dim Block = Function() {Sheet(F).GetValue(49, 0), Sheet(F).GetValue(50, 0)}
+            OnUi(Sub() Assert.Equal({"BUYER-T ", "BUYER-T"}, Block()))
+            OnUi(Sub() F.btnSearch.PerformClick())
+            OnUi(Sub() Assert.Equal({"BUYER-T ", "BUYER-T"}, Block()))
+        Finally
+            Close(F)
+            Exec("DELETE FROM DYE_OUT_DIRECTION WHERE OUT_DATE = '20301201'")
+        End Try
+    End Sub
+
     Private Sub DeleteTest()
         Exec("DELETE FROM TEST_REPORT_HEAD WHERE CHULNO = 'T-C1'")
         Exec("DELETE FROM TEST_REPORT_LINE WHERE CHULNO = 'T-C1'")

@@ -163,7 +163,13 @@ Namespace FarPoint.Win.Spread
             If cs.BorderLeft <> SS.BorderStyle.None OrElse cs.BorderTop <> SS.BorderStyle.None OrElse rightSide <> SS.BorderStyle.None OrElse bottomSide <> SS.BorderStyle.None Then
                 target.Border = New FarPoint.Win.ComplexBorder(Side(cs.BorderLeft), Side(cs.BorderTop), Side(rightSide), Side(bottomSide))
             End If
-            If cs.FillPattern = SS.FillPattern.SolidForeground Then
+            Dim fill As SS.FillPattern = SS.FillPattern.NoFill
+            Try
+                fill = cs.FillPattern
+            Catch ex As InvalidOperationException
+                ' An .xlsx fill that names no pattern (<patternFill/>, as openpyxl writes it) is no fill.
+            End Try
+            If fill = SS.FillPattern.SolidForeground Then
                 Dim rgb As Byte() = Nothing
                 Dim xc As SS.ExtendedColor = TryCast(cs.FillForegroundColorColor, SS.ExtendedColor)
                 If xc IsNot Nothing Then
