@@ -244,11 +244,13 @@ Namespace FarPoint.Win.Spread
                     If sheet.GridShowHorizontal Then g.DrawLine(p, rect.X, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
                 End Using
             End If
-            ' Content keeps clear of the border's inset (else of the grid line) and of the cell's padding.
+            ' Content keeps clear of the border's inset (else of the grid line) and is laid out inside
+            ' the cell's padding; a line taller than that may run into the padding, not past the border.
             Dim inner As New Rectangle(rect.X, rect.Y, rect.Width - 1, rect.Height - 1)
             If style.BorderValue IsNot Nothing Then inner = Shrink(rect, style.BorderValue.Inset)
+            Dim clip As Rectangle = inner
             If style.PaddingValue IsNot Nothing Then inner = Shrink(inner, style.PaddingValue)
-            CallPaint(g, inner, style, ct, value, selected, o)
+            CallPaint(g, inner, style, ct, value, selected, o, clip)
             If style.BorderValue IsNot Nothing Then style.BorderValue.Paint(g, rect.X, rect.Y, rect.Width, rect.Height)
         End Sub
 
@@ -257,7 +259,7 @@ Namespace FarPoint.Win.Spread
             Return New Rectangle(r.X + i.Left, r.Y + i.Top, r.Width - i.Left - i.Right, r.Height - i.Top - i.Bottom)
         End Function
 
-        Private Sub CallPaint(ByVal g As Graphics, ByVal r As Rectangle, ByVal style As StyleInfo, ByVal ct As ICellType, ByVal value As Object, ByVal selected As Boolean, ByVal o As RenderOptions)
+        Private Sub CallPaint(ByVal g As Graphics, ByVal r As Rectangle, ByVal style As StyleInfo, ByVal ct As ICellType, ByVal value As Object, ByVal selected As Boolean, ByVal o As RenderOptions, Optional ByVal clip As Rectangle? = Nothing)
             If r.Width <= 0 OrElse r.Height <= 0 Then Return
             If value Is Nothing AndAlso Not TypeOf ct Is ButtonCellType Then Return
             Dim s As StyleInfo = style
@@ -269,7 +271,7 @@ Namespace FarPoint.Win.Spread
             Dim b As BaseCellType = If(TryCast(ct, BaseCellType), GeneralType)
             Dim state As GraphicsState = g.Save()
             Try
-                g.IntersectClip(r)
+                g.IntersectClip(If(clip, r))
                 b.PaintCell(g, r, New Appearance(s), value, selected, s.LockedValue.GetValueOrDefault(), o.Zoom)
             Finally
                 g.Restore(state)
