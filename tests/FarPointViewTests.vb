@@ -53,7 +53,8 @@ Public Class FarPointViewTests
 
     <Fact>
     Public Sub OpenExcelTakesAnXlsxWhoseFillNamesNoPattern()
-        ' Common tools write <patternFill/> with no pattern type: such a fill is no fill.
+        ' Common tools write <patternFill/> with no pattern type: such a fill is no fill. Some leave out
+        ' <sheetFormatPr>: the rows keep a height.
         Dim Path = TempFile(".xlsx")
         Dim Wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
         Dim Ws = Wb.CreateSheet("양식")
@@ -61,6 +62,7 @@ Public Class FarPointViewTests
         Ws.AddMergedRegion(New CellRangeAddress(0, 0, 0, 2))
         Ws.CreateRow(1).CreateCell(1).SetCellValue(12.5)
         Wb.GetStylesSource().GetFillAt(0).GetCTFill().GetPatternFill().patternType = Nothing
+        DirectCast(Ws, NPOI.XSSF.UserModel.XSSFSheet).GetCTWorksheet().sheetFormatPr = Nothing
         Using Fs As New IO.FileStream(Path, IO.FileMode.Create)
             Wb.Write(Fs)
         End Using
@@ -72,6 +74,7 @@ Public Class FarPointViewTests
                          Dim S = V.Sheets(0)
                          Assert.Equal({"편직 일보", 12.5}, {S.GetValue(0, 0), S.GetValue(1, 1)})
                          Assert.Equal(3, S.GetSpanCell(0, 1).ColumnCount)
+                         Assert.Equal(20.0F, S.Rows(1).Height)
                      End Using
                  End Sub)
         Finally

@@ -75,7 +75,8 @@ Namespace FarPoint.Win.Spread
             Next
             sv.RowCount = Math.Max(rows, 1)
             sv.ColumnCount = Math.Max(cols, 1)
-            sv.SetRowHeight(-1, CInt(Math.Round(ws.DefaultRowHeightInPoints * 96 / 72)))
+            ' A sheet with no <sheetFormatPr> gives 0: its rows keep the sheet's default height.
+            If ws.DefaultRowHeightInPoints > 0 Then sv.SetRowHeight(-1, CInt(Math.Round(ws.DefaultRowHeightInPoints * 96 / 72)))
             For c As Integer = 0 To sv.ColumnCount - 1
                 sv.SetColumnWidth(c, CInt(Math.Round(ws.GetColumnWidthInPixels(c))))
                 If ws.IsColumnHidden(c) Then sv.Columns(c).Visible = False
@@ -86,7 +87,7 @@ Namespace FarPoint.Win.Spread
                 If row Is Nothing Then Continue For
                 If row.ZeroHeight Then
                     sv.SetRowHeight(r, 0)
-                ElseIf row.IsFormatted OrElse row.Height <> ws.DefaultRowHeight Then
+                ElseIf row.HeightInPoints > 0 AndAlso (row.IsFormatted OrElse row.Height <> ws.DefaultRowHeight) Then
                     sv.SetRowHeight(r, CInt(Math.Round(row.HeightInPoints * 96 / 72)))
                 End If
                 For Each cell As SS.ICell In row.Cells
