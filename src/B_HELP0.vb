@@ -20,7 +20,7 @@ Public Class B_HELP0
 		Me.CancelButton = btnbr2
 	End Sub
 
-	Private Sub btnBR2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnbL1.Click
+	Private Sub btnBR2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnbr2.Click
 		Me.Close()
 	End Sub
 End Class
