@@ -65,11 +65,11 @@ Public Class B_HELP3
             Dim intRow As Integer = 0
             Dim strValue As String = ""
 
-            For intCnt = 1 To vS1.ActiveSheet.Rows.Count
+            For intCnt = 0 To vS1.ActiveSheet.Rows.Count - 1
                 ' Only rows that are ticked and have a non-empty code are collected. If none
                 ' match, RetValue is set to an empty string and the dialog still closes.
                 If getData(vS1, 0, intCnt) = "1" And getData(vS1, 1, intCnt) <> "" Then
-                    strValue &= "[" & getData(vS1, 0, intCnt) & "]" & getData(vS1, 2, intCnt) & ";"
+                    strValue &= "[" & getData(vS1, 1, intCnt) & "]" & getData(vS1, 2, intCnt) & ";"
                     intRow += 1
                 End If
             Next intCnt
@@ -119,14 +119,17 @@ Public Class B_HELP3
         Else
 
             If sender.Equals(vS1) Then
-                If e.Row <> -1 Then btnBR1.PerformClick()
-                ' The mapping here is the reverse of multi mode. It runs for data rows too, after
-                ' the pick attempt.
-                If e.Column = 2 Then proHEAD = 1 Else proHEAD = 2
+                If e.Row <> -1 Then
+                    btnBR1.PerformClick()
+                Else
+                    ' The mapping here is the reverse of multi mode. It runs for the column header
+                    ' only.
+                    If e.Column = 2 Then proHEAD = 1 Else proHEAD = 2
 
-                '검색
-                DATA_SEARCH01(proHEAD)
-                vS1.Focus()
+                    '검색
+                    DATA_SEARCH01(proHEAD)
+                    vS1.Focus()
+                End If
             End If
 
             If sender.Equals(vS2) Then
