@@ -64,6 +64,7 @@ Public Class H_STYLE
             If sender.Equals(vS1) = True Then
                 If e.Row <> -1 Then
                     btnBR1.PerformClick()
+                    Exit Sub
                 End If
 
                 If e.Column = 2 Then
