@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Public Class ComboSelect
     Private m_Data As String = "", m_SendTab As Boolean = True
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
-    Private m_ButtonTitle As String, m_ButtonEnabled As Boolean = False
+    Private m_ButtonTitle As String = "Title", m_ButtonEnabled As Boolean = False
     Private m_ComboBoxEnabled As Boolean = True
     Private m_ComboBoxDropDownStyle As ComboBoxStyle = ComboBoxStyle.DropDownList
 
@@ -159,5 +159,7 @@ Public Class ComboSelect
     Public Function Clear() As Boolean
         Me.cboText.Items.Clear()
         Me.cboText.Text = ""
+        Me.m_Data = ""
+        Return True
     End Function
 End Class
