@@ -74,7 +74,7 @@ Public NotInheritable Class CrystalAddImages
 
     Public Shared Function ImageTable() As DataTable
         Dim dt As DataTable = Nothing
-        Static dr As DataRow = Nothing
+        Dim dr As DataRow = Nothing
 
         Try
             dt = New DataTable
