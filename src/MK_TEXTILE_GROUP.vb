@@ -111,7 +111,7 @@ Module MK_TEXTILE_GROUP
 
     Public Sub MOVE_MK_TEXTILE_GROUP(ByVal drD_MK_TEXTILE_GROUP As SqlClient.SqlDataReader)
         Try
-            CLEAR_REPORT()
+            CLEAR_MK_TEXTILE_GROUP()
             If IsDBNull(drD_MK_TEXTILE_GROUP("TG_CODE")) = False Then D_MK_TEXTILE_GROUP.TG_CODE = Trim(drD_MK_TEXTILE_GROUP("TG_CODE"))
             If IsDBNull(drD_MK_TEXTILE_GROUP("TG_NAME")) = False Then D_MK_TEXTILE_GROUP.TG_NAME = Trim(drD_MK_TEXTILE_GROUP("TG_NAME"))
             If IsDBNull(drD_MK_TEXTILE_GROUP("TG_CODE1")) = False Then D_MK_TEXTILE_GROUP.TG_CODE1 = Trim(drD_MK_TEXTILE_GROUP("TG_CODE1"))
