@@ -304,8 +304,8 @@ Module M_CTR
         Dim RET As String = ""
         Dim i As Integer = 0
 
-        If Value = "" Then Return False
-        If CodeLength < 0 Then Return False
+        If Value = "" Then Return ""
+        If CodeLength < 0 Then Return ""
 
         i = Value.IndexOf(Sep1)
 
@@ -335,7 +335,7 @@ Module M_CTR
         Dim A As String = Nothing
         Dim B As Integer = 0
 
-        If AC.clbText.Items.Count > 0 Then
+        If AC.clbText.CheckedItems.Count > 0 Then
             A = " ("
             For B = 0 To AC.clbText.Items.Count - 1
                 If AC.clbText.GetItemChecked(B) = True Then
