@@ -16,7 +16,7 @@ Module M_FTP
 
             ' Dir() with no argument continues this listing, so no other Dir call may run inside
             ' the loop.
-            TempFileStr = Dir(TempAllFile, FileAttribute.Directory)
+            TempFileStr = Dir(TempAllFile, FileAttribute.Normal)
             Do Until TempFileStr = ""
                 Kill(TempAllFile & TempFileStr)
                 TempFileStr = Dir()
@@ -55,7 +55,7 @@ Module M_FTP
 
             ' uploadUrl must use the ftp scheme, or the request is not an FtpWebRequest.
             ftpStream = reqFTP.GetRequestStream()
-            fs = System.IO.File.Open(fileName, System.IO.FileMode.Open)
+            fs = System.IO.File.Open(fileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
             ' A VB array bound of 1024 gives a 1025-byte buffer.
             Dim buffer As Byte() = New Byte(1024) {}
             Dim readBytes As Integer = 0
