@@ -31,9 +31,8 @@ Module M_G_CONV
         If IsNothing(Value) = False Then
             Dim s As String = Trim(Value.ToShortDateString())
 
-            ' Mid converts the Date to text using the current culture. Positions 1-4, 6-7 and 9-10
-            ' assume a yyyy?MM?dd layout.
-            s = Mid(Value, 1, 4) & "/" & Mid(Value, 6, 2) & "/" & Mid(Value, 9, 2)
+            ' The Date is formatted as yyyy/MM/dd independently of the current culture.
+            s = Value.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture)
             If s = "0001/01/01" Then
                 Return ""
             Else
