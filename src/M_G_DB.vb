@@ -120,7 +120,7 @@ Module M_G_DB
         Dim ret_date As String
         Dim ret_time As String
 
-        ' Any exception here is swallowed with no message, and the function returns Nothing.
+        ' Any exception here is shown and logged, and the function returns Nothing.
         Try
 
             ' Date, time and weekday come from separate GETDATE calls, so near midnight they can
@@ -148,7 +148,8 @@ Module M_G_DB
             ret_time = cmd.ExecuteScalar()
             SQLServer_Now_Word = ret_date & ret_time
         Catch ex As Exception
-
+            Call M_CTR.MsgLogBox(ex)
+            Return Nothing
         End Try
     End Function
 #End Region
