@@ -3,7 +3,7 @@ Module M_L_CTRL
         If IsNothing(Mask) <> True AndAlso Trim(Mask) <> "" Then ctr.TextMask = Mask
         If Value <> "" Then
             ' The mask is reused for formatting with # turned into 0, so ###-## formats as 000-00.
-            Dim sMask As String = Mask.Replace("#", "0")
+            Dim sMask As String = If(Mask, "").Replace("#", "0")
             ctr.Text = M_G_CONV.OBJ2MASK(Value, sMask)
         End If
     End Sub
@@ -264,14 +264,15 @@ Module M_L_CTRL
         '-- 수정
         If IsNothing(errCtr) = False Then errCtr.Dispose()
         For i = 0 To ctrDATA.ActiveSheet.RowCount - 1
-            If InStr(M_SPREAD.getData(ctrDATA, 0, i), "'") > 0 Then
+            If InStr(M_SPREAD.getData(ctrDATA, Col, i), "'") > 0 Then
                 M_CTR.MsgBoxEx(sMsg2, MsgBoxStyle.OkOnly, , ctrDATA, errCtr)
                 If ctrDATA.Enabled = True And ctrDATA.Visible = True Then
-                    ctrDATA.ActiveSheet.SetActiveCell(i, 0)
+                    ctrDATA.ActiveSheet.SetActiveCell(i, Col)
                     ctrDATA.Focus() : Return (False)
                 End If
             End If
         Next
+        Return (True)
     End Function
 
     Public Sub OBJ_AUTOCOMPLETE(ByRef ctr As System.Windows.Forms.TextBox, ByVal value() As String, Optional ByVal Use As Boolean = True)
@@ -296,6 +297,7 @@ Module M_L_CTRL
                 ctr.TextBoxSQL = SQL
                 ctr.SetAutoComplete()
             End If
+            Return (True)
         Catch ex As Exception
             M_CTR.MsgLogBox(ex)
             Return (False)
