@@ -113,7 +113,7 @@ Module M_SPREAD
             End If
         End If
 
-        spr.ActiveSheet.Cells(0, 0, spr.ActiveSheet.RowCount - 1, spr.ActiveSheet.ColumnCount - 1).ForeColor = Color.Black
+        If spr.ActiveSheet.RowCount > 0 Then spr.ActiveSheet.Cells(0, 0, spr.ActiveSheet.RowCount - 1, spr.ActiveSheet.ColumnCount - 1).ForeColor = Color.Black
 
     End Sub
     Public Sub SPR_END(ByRef spr As SpreadP1)
@@ -199,7 +199,7 @@ Module M_SPREAD
         If IsDBNull(Value) Then Value = ""
         If IsNumeric(Value) And Style <> "" Then
             Value = Format(CDbl(Value), Style)
-        ElseIf Value <> "" And Style <> "" Then
+        ElseIf CStr(Value) <> "" And Style <> "" Then
             Value = Format(CStr(Value), Style)
 
         End If
