@@ -7,7 +7,7 @@ Imports System.ComponentModel
 Public Class NoneSelect
 
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
     Private m_ButtonEnabled As Boolean = True
     Private m_SendTab As Boolean = True
 
@@ -46,8 +46,8 @@ Public Class NoneSelect
             Return m_ButtonTitle
         End Get
         Set(ByVal value As String)
-            ' The getter returns only this stored copy. It stays Nothing until set, even while the
-            ' button shows its designer text "Title".
+            ' The getter returns only this stored copy. It starts as "Title", matching the button's
+            ' designer text.
             m_ButtonTitle = value
             btnTitle.Text = value
         End Set
