@@ -130,9 +130,9 @@ Public Class NumericSelect
             nudText.ReadOnly = value
 
             If value = False Then
-                nudText.BackColor = M_CTR.cDisabledColor
-            Else
                 nudText.BackColor = M_CTR.cEnabledColor
+            Else
+                nudText.BackColor = M_CTR.cDisabledColor
             End If
         End Set
     End Property
