@@ -89,7 +89,7 @@ Public Class P_OUTPUT_DIRECTION : Inherits Peace.B_PFP1
     Private Sub vS1_ActiveSheetChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles vS1.ActiveSheetChanged
         Call M_L_CTRL.CTR_CLEAR(Me.pnlTop)
         Call M_L_CTRL.CTR_CLEAR(Me.grpCond)
-        Call DATA_SEARCH01()
+        Call btnSearch_Click(sender, e)
     End Sub
 
     Private Function DATA_SEARCH01() As Boolean
@@ -471,6 +471,7 @@ Public Class P_OUTPUT_DIRECTION : Inherits Peace.B_PFP1
             End With
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            Call MsgLogBox(ex)
         End Try
     End Sub
 #End Region
