@@ -578,7 +578,7 @@ Partial Class P_REPORT
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
         Me.TableLayoutPanel2.Controls.Add(Me.objREPORTSAVE, 0, 0)
-        Me.TableLayoutPanel2.Controls.Add(Me.objREPORTDELETE, 1, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.objREPORTDELETE, 2, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.objPRINT, 1, 0)
         Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.TableLayoutPanel2.Location = New System.Drawing.Point(1, 47)
