@@ -283,7 +283,7 @@ Public Class P_RPT_KNIT_DAILY_REMAININGAMOUNT_MANAGEMENT
                 ' negative is red, and zero is black.
                 If CDec(dr(16)) > 0 Then
                     vS1.Sheets(vS1.ActiveSheetIndex).Cells(nRow, 26, nRow, 26).ForeColor = Color.Blue
-                    setData(vS1, 26, nRow, "+" + dr("JAN_KG"), "", False)
+                    setData(vS1, 26, nRow, "+" & dr("JAN_KG"), "", False)
                 ElseIf CDec(dr(16) < 0) Then
                     vS1.Sheets(vS1.ActiveSheetIndex).Cells(nRow, 26, nRow, 26).ForeColor = Color.Red
                     setData(vS1, 26, nRow, dr("JAN_KG"), "", False)
@@ -383,7 +383,11 @@ Public Class P_RPT_KNIT_DAILY_REMAININGAMOUNT_MANAGEMENT
             Call SPR_END(vS1)
             Return True
         Catch ex As Exception
-            ' On any error, the failure is logged and the function returns False.
+            ' On any error, the progress display is hidden, layout is resumed, the failure is
+            ' logged and the function returns False.
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
             Return False
         End Try
