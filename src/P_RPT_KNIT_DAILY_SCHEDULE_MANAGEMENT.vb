@@ -560,6 +560,9 @@ Public Class P_RPT_KNIT_DAILY_SCHEDULE_MANAGEMENT
 
             Return True
         Catch ex As Exception
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             Call MsgLogBox(ex)
             Return False
         End Try
@@ -772,7 +775,7 @@ Public Class P_RPT_KNIT_DAILY_SCHEDULE_MANAGEMENT
             End With
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
-
+            Call MsgLogBox(ex)
         End Try
     End Sub
 
