@@ -304,7 +304,7 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
             ' Creates rows pROW to pROW + cal3 - 1. The loop below then stamps the template row's
             ' format onto each of them: it copies row pROW and clears only the values.
             vS1.ActiveSheet.AddRows(iRow + 1, cal3 - 1)
-            For i = 0 To cal3
+            For i = 0 To cal3 - 1
                 vS1.ActiveSheet.SetRowHeight(iRow, RHEIGHT)
 
                 vS1.ActiveSheet.CopyRange(pROW, 0, _
@@ -518,6 +518,9 @@ Public Class P_RPT_KNIT_EQUIMENT_GOAL
 
         Catch ex As Exception
 
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
             DATA_SEARCH01 = False
 
