@@ -473,6 +473,9 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
             DATA_SEARCH01 = True
 
         Catch ex As Exception
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            Call vS1.ResumeLayout(True)
             Call MsgLogBox(ex)
             Return False
         End Try
