@@ -306,7 +306,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
                         ' "+", negative red, zero black.
                         If CDec(DataROW(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 12, rowindex, 12).ForeColor = Color.Blue
-                            M_SPREAD.setData(vS1, 12, rowindex, "+" + DataROW("MIDAL_QTY"), "", False)
+                            M_SPREAD.setData(vS1, 12, rowindex, "+" & DataROW("MIDAL_QTY"), "", False)
                         ElseIf CDec(DataROW(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 12, rowindex, 12).ForeColor = Color.Red
                             M_SPREAD.setData(vS1, 12, rowindex, DataROW("MIDAL_QTY"), "", False)
@@ -321,7 +321,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
 
                         If CDec(DataROW(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 12, rowindex, 12).ForeColor = Color.Blue
-                            M_SPREAD.setData(vS1, 12, rowindex, "+" + DataROW("MIDAL_QTY"), "", False)
+                            M_SPREAD.setData(vS1, 12, rowindex, "+" & DataROW("MIDAL_QTY"), "", False)
                         ElseIf CDec(DataROW(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 12, rowindex, 12).ForeColor = Color.Red
                             M_SPREAD.setData(vS1, 12, rowindex, DataROW("MIDAL_QTY"), "", False)
@@ -346,7 +346,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
 
                         If CDec(DataROW(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 11, rowindex, 11).ForeColor = Color.Blue
-                            M_SPREAD.setData(vS1, 11, rowindex, "+" + DataROW("MIDAL_QTY"), "", False)
+                            M_SPREAD.setData(vS1, 11, rowindex, "+" & DataROW("MIDAL_QTY"), "", False)
                         ElseIf CDec(DataROW(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 11, rowindex, 11).ForeColor = Color.Red
                             M_SPREAD.setData(vS1, 11, rowindex, DataROW("MIDAL_QTY"), "", False)
@@ -361,7 +361,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
 
                         If CDec(DataROW(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 11, rowindex, 11).ForeColor = Color.Blue
-                            M_SPREAD.setData(vS1, 11, rowindex, "+" + DataROW("MIDAL_QTY"), "", False)
+                            M_SPREAD.setData(vS1, 11, rowindex, "+" & DataROW("MIDAL_QTY"), "", False)
                         ElseIf CDec(DataROW(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(rowindex, 11, rowindex, 11).ForeColor = Color.Red
                             M_SPREAD.setData(vS1, 11, rowindex, DataROW("MIDAL_QTY"), "", False)
@@ -481,6 +481,9 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
             Return True
 
         Catch ex As Exception
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
             Return False
         End Try
