@@ -526,6 +526,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
             Call M_SPREAD.SPR_END(vS1)
             Return True
         Catch ex As Exception
+            ProgressBar1.Visible = False : PanelP11.Visible = False : vS1.ResumeLayout(True)
             Call MsgLogBox(ex) : Return False
         End Try
     End Function
