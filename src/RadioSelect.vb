@@ -139,7 +139,9 @@ Public Class RadioSelect
             ' Removing a control shifts the later ones down, so j only moves past controls that
             ' are kept, and n shrinks so the loop never reads past the end.
             If tlpMain.Controls(j).GetType.Name.ToString = "RadioButtonP1" Then
+                Dim rmv As Control = tlpMain.Controls(j)
                 tlpMain.Controls.RemoveAt(j)
+                rmv.Dispose()
                 n = n - 1
             Else
                 j = j + 1
