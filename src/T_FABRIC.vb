@@ -189,7 +189,7 @@ Module T_FABRIC
     End Sub
 
 
-    Private Sub NULL_ZERO(ByVal xFABRIC As T_FABRIC_AREA)
+    Private Sub NULL_ZERO(ByRef xFABRIC As T_FABRIC_AREA)
 
         Try
             xFABRIC.FSEL = Trim(xFABRIC.FSEL)
