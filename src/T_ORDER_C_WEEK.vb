@@ -429,7 +429,7 @@ Module T_ORDER_C_WEEK
                 dr01.Read()
 
                 ' 003 권역은 그동안 SP_PROD_ORDER_C_WEEK 에서 처리된 UAS,GTS OJOB 단어 검사처리를 삭제
-                If dr01("AREA") = "003" Then
+                If ParamValue(dr01("AREA")) = "003" Then
                     SQL01 = " EXEC [SP_PROD_ORDER_C_WEEK_GT] " & Condition
                 Else
                     SQL01 = " EXEC [SP_PROD_ORDER_C_WEEK] " & Condition
@@ -477,6 +477,7 @@ Module T_ORDER_C_WEEK
             SQL01 = SQL01 & " WEEK,"
             SQL01 = SQL01 & " SUB_COM,"
             SQL01 = SQL01 & " OUT_COM,"
+            SQL01 = SQL01 & " PRCCD,"
             SQL01 = SQL01 & " SDATE,"
             SQL01 = SQL01 & " EDATE,"
             SQL01 = SQL01 & " OWGT,"
@@ -492,6 +493,7 @@ Module T_ORDER_C_WEEK
             SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.WEEK, "'", "''") & "', "
             SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.SUB_COM, "'", "''") & "', "
             SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.OUT_COM, "'", "''") & "', "
+            SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.PRCCD, "'", "''") & "', "
             SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.SDATE, "'", "''") & "', "
             SQL01 = SQL01 & "  '" & Replace(zORDER_C_WEEK.EDATE, "'", "''") & "', "
             SQL01 = SQL01 & "   " & zORDER_C_WEEK.OWGT & " , "
