@@ -35,13 +35,13 @@ Module T_ORDER_C_WEEK_TOT
         Try
 
             SqlStr = " SELECT * FROM T_ORDER_C_WEEK_TOT "
-            SqlStr = SqlStr & " WHERE SEQ	 = '" & SqlText(COM_CODE) & "' "
-            SqlStr = SqlStr & "   AND JDATE		 = '" & SqlText(PO_NO) & "' "
-            SqlStr = SqlStr & "   AND COM_CODE		 = '" & SqlText(WS_SERL) & "' "
-            SqlStr = SqlStr & "   AND PO_NO		 = '" & SqlText(NAME_NO) & "' "
-            SqlStr = SqlStr & "   AND WS_SERL		 = '" & SqlText(JDATE) & "' "
-            SqlStr = SqlStr & "   AND NAME_NO		 = '" & SqlText(WEEK) & "' "
-            SqlStr = SqlStr & "   AND WORK_DATE		 = '" & SqlText(SUB_COM) & "' "
+            SqlStr = SqlStr & " WHERE COM_CODE	 = '" & SqlText(COM_CODE) & "' "
+            SqlStr = SqlStr & "   AND PO_NO		 = '" & SqlText(PO_NO) & "' "
+            SqlStr = SqlStr & "   AND WS_SERL		 = '" & SqlText(WS_SERL) & "' "
+            SqlStr = SqlStr & "   AND NAME_NO		 = '" & SqlText(NAME_NO) & "' "
+            SqlStr = SqlStr & "   AND JDATE		 = '" & SqlText(JDATE) & "' "
+            SqlStr = SqlStr & "   AND WEEK		 = '" & SqlText(WEEK) & "' "
+            SqlStr = SqlStr & "   AND SUB_COM		 = '" & SqlText(SUB_COM) & "' "
             SqlStr = SqlStr & "   AND PRCCD		 = '" & SqlText(PRCCD) & "' "
 
             cmd = New SqlCommand(SqlStr, cn)
@@ -233,6 +233,14 @@ Module T_ORDER_C_WEEK_TOT
             D_ORDER_C_WEEK_TOT.WS_SERL = ""
             D_ORDER_C_WEEK_TOT.NAME_NO = ""
             D_ORDER_C_WEEK_TOT.JDATE = ""
+            D_ORDER_C_WEEK_TOT.SEQ = ""
+            D_ORDER_C_WEEK_TOT.WEEK1 = ""
+            D_ORDER_C_WEEK_TOT.WEEK2 = ""
+            D_ORDER_C_WEEK_TOT.WORK_DATE = ""
+            D_ORDER_C_WEEK_TOT.PRCCD = ""
+            D_ORDER_C_WEEK_TOT.TKG = 0
+            D_ORDER_C_WEEK_TOT.KCODE = ""
+            D_ORDER_C_WEEK_TOT.IN_DATE = ""
 
         Catch ex As Exception
             MsgBox(ex.Message, 0, "CLEAR_ORDER_C_WEEK_TOT")
@@ -448,6 +456,8 @@ Module T_ORDER_C_WEEK_TOT
         Catch ex As Exception
             MsgBox(ex.Message)
             Return -1
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
         End Try
     End Function
     '**********************************************************************************
