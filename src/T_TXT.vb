@@ -111,7 +111,7 @@ Module TSL15
     Public Sub MOVE_TSL15(ByVal drD_TSL15 As SqlClient.SqlDataReader)
         Try
 
-            CLEAR_REPORT()
+            CLEAR_TSL15()
 
             If Not IsDBNull(drD_TSL15("CODE")) Then D_TSL15.CODE = Trim(drD_TSL15("CODE"))
             If Not IsDBNull(drD_TSL15("KNAME")) Then D_TSL15.KNAME = Trim(drD_TSL15("KNAME"))
@@ -235,7 +235,7 @@ Module T_STYLE
             sqlSTYLE = sqlSTYLE & " STYLE_NO STNO "
             sqlSTYLE = sqlSTYLE & "FROM JWDB_VIET.DBO.MK_JSTYLE A "
             sqlSTYLE = sqlSTYLE & "LEFT OUTER JOIN PFK7101 C "
-            sqlSTYLE = sqlSTYLE & "ON CAST(FORMAT(CAST(COM_CODE AS INT),' 00####') AS CHAR(6))" & Chr(9) & Chr(9) & "=" & Chr(9) & "C.K7101_GCODE "
+            sqlSTYLE = sqlSTYLE & "ON CAST(FORMAT(CAST(COM_CODE AS INT),'00####') AS CHAR(6))" & Chr(9) & Chr(9) & "=" & Chr(9) & "C.K7101_GCODE "
 
             sqlSTYLE = sqlSTYLE & " UNION "
 
@@ -246,7 +246,7 @@ Module T_STYLE
             sqlSTYLE = sqlSTYLE & " STYLE_NO STNO "
             sqlSTYLE = sqlSTYLE & "FROM JWDB_VIET.DBO.SMP_MAIN A "
             sqlSTYLE = sqlSTYLE & "LEFT OUTER JOIN PFK7101 C "
-            sqlSTYLE = sqlSTYLE & "ON CAST(FORMAT(CAST(COM_CODE AS INT),' 00####') AS CHAR(6))" & Chr(9) & "=" & Chr(9) & "C.K7101_GCODE "
+            sqlSTYLE = sqlSTYLE & "ON CAST(FORMAT(CAST(COM_CODE AS INT),'00####') AS CHAR(6))" & Chr(9) & "=" & Chr(9) & "C.K7101_GCODE "
 
             sqlSTYLE = sqlSTYLE & "SELECT * "
             sqlSTYLE = sqlSTYLE & "FROM #TMP "
