@@ -16,6 +16,8 @@ Public Class TermSelect
         '초기값
         m_SDATE = Now.Date
         m_EDATE = Now.Date
+        Me.dtpSDate.Value = m_SDATE
+        Me.dtpEDate.Value = m_EDATE
     End Sub
 
     Private Sub btnTitle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTitle.Click
@@ -24,6 +26,7 @@ Public Class TermSelect
         Dim Form As New Cal_DB(iDbInfo, CStr(dtpSDate.Value), CStr(dtpEDate.Value))
         ' The dialog is modal, so btnTitleClick is raised only after it closes.
         Form.ShowDialog()
+        Form.Dispose()
         RaiseEvent btnTitleClick(sender, e)
     End Sub
 
