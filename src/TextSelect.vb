@@ -384,8 +384,12 @@ Public Class TextSelect
                     Exit Sub
                 End If
             Else
-                ' The query runs on M_L_VAR.cn.
-                ds = M_G_DB.SqlDS(SQL, M_L_VAR.cn)
+                ' The query runs on conn when it is set, otherwise on M_L_VAR.cn.
+                If IsNothing(conn) = False Then
+                    ds = M_G_DB.SqlDS(SQL, conn)
+                Else
+                    ds = M_G_DB.SqlDS(SQL, M_L_VAR.cn)
+                End If
 
                 If ds.Tables(0).Rows.Count > 0 Then
 
