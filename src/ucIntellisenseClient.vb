@@ -167,6 +167,7 @@ Public Class ucIntellisenseClient
         lstSearchList.Items.Clear()
 
         If strText <> "" And _search = True Then
+            ttpCode.ToolTipTitle = ""
             SearchText(strText)
         Else
             ' An empty box or a programmatic change drops the stored code.
