@@ -248,7 +248,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         ' position, so the procedure's column order must stay fixed.
                         If CDec(DSR01(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 13, xROW, 13).ForeColor = Color.Blue
-                            Call setData(vS1, 13, xROW, "+" + DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
+                            Call setData(vS1, 13, xROW, "+" & DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
                         ElseIf CDec(DSR01(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 13, xROW, 13).ForeColor = Color.Red
                             Call setData(vS1, 13, xROW, DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
@@ -261,7 +261,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 16, xROW, DSR01.Item("MAKE_AMT"))     '(실 생산금)
                         If CDec(DSR01(16)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 17, xROW, 17).ForeColor = Color.Blue
-                            Call setData(vS1, 17, xROW, "+" + DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
+                            Call setData(vS1, 17, xROW, "+" & DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
                         ElseIf CDec(DSR01(16) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 17, xROW, 17).ForeColor = Color.Red
                             Call setData(vS1, 17, xROW, DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
@@ -277,7 +277,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 12, xROW, IIf(DSR01.Item("MAKE_RATE") = 0, "", DSR01.Item("MAKE_RATE")))      '(율)
                         If CDec(DSR01(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 13, xROW, 13).ForeColor = Color.Blue
-                            Call setData(vS1, 13, xROW, "+" + DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
+                            Call setData(vS1, 13, xROW, "+" & DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
                         ElseIf CDec(DSR01(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 13, xROW, 13).ForeColor = Color.Red
                             Call setData(vS1, 13, xROW, DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
@@ -290,7 +290,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 16, xROW, IIf(DSR01.Item("MAKE_AMT") = 0, "", DSR01.Item("MAKE_AMT")))      '(실 생산금)
                         If CDec(DSR01(16)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 17, xROW, 17).ForeColor = Color.Blue
-                            Call setData(vS1, 17, xROW, "+" + DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
+                            Call setData(vS1, 17, xROW, "+" & DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
                         ElseIf CDec(DSR01(16) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 17, xROW, 17).ForeColor = Color.Red
                             Call setData(vS1, 17, xROW, DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
@@ -321,7 +321,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
 
                         If CDec(DSR01(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 12, xROW, 12).ForeColor = Color.Blue
-                            Call setData(vS1, 12, xROW, "+" + DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
+                            Call setData(vS1, 12, xROW, "+" & DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
                         ElseIf CDec(DSR01(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 12, xROW, 12).ForeColor = Color.Red
                             Call setData(vS1, 12, xROW, DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
@@ -337,7 +337,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 11, xROW, IIf(DSR01.Item("MAKE_RATE") = 0, "", DSR01.Item("MAKE_RATE")))      '(율)
                         If CDec(DSR01(12)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 12, xROW, 12).ForeColor = Color.Blue
-                            Call setData(vS1, 12, xROW, "+" + DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
+                            Call setData(vS1, 12, xROW, "+" & DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
                         ElseIf CDec(DSR01(12) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 12, xROW, 12).ForeColor = Color.Red
                             Call setData(vS1, 12, xROW, DSR01.Item("MIDAL_QTY"))     '(미달/과생 수량)
@@ -365,7 +365,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 10, xROW, DSR01.Item("MAKE_AMT"))  '(실 생산금)
                         If CDec(DSR01(16)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 11, xROW, 11).ForeColor = Color.Blue
-                            Call setData(vS1, 11, xROW, "+" + DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
+                            Call setData(vS1, 11, xROW, "+" & DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
                         ElseIf CDec(DSR01(16) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 11, xROW, 11).ForeColor = Color.Red
                             Call setData(vS1, 11, xROW, DSR01.Item("MIDAL_AMT"))    '(미달/과생 금액)
@@ -380,7 +380,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION_JOJUNG
                         Call setData(vS1, 10, xROW, IIf(DSR01.Item("MAKE_AMT") = 0, "", DSR01.Item("MAKE_AMT")))      '(실 생산금)
                         If CDec(DSR01(16)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 11, xROW, 11).ForeColor = Color.Blue
-                            Call setData(vS1, 11, xROW, "+" + DSR01.Item("MIDAL_AMT"))     '(미달/과생 금액)
+                            Call setData(vS1, 11, xROW, "+" & DSR01.Item("MIDAL_AMT"))     '(미달/과생 금액)
                         ElseIf CDec(DSR01(16) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(xROW, 11, xROW, 11).ForeColor = Color.Red
                             Call setData(vS1, 11, xROW, DSR01.Item("MIDAL_AMT"))     '(미달/과생 금액)

@@ -243,7 +243,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
                         ' blue text, a negative one red.
                         If CDec(DR01(10)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("QTY3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("QTY3"), "", False)
                         ElseIf CDec(DR01(10) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("QTY3"), "", False)
@@ -254,7 +254,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(11)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE1"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE1"), "", False)
                         ElseIf CDec(DR01(11) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE1"), "", False)
@@ -268,7 +268,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(14)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 14, R01, 14).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 14, R01, "+" + DR01("AMT3"), "", False)
+                            Call M_SPREAD.setData(vS1, 14, R01, "+" & DR01("AMT3"), "", False)
                         ElseIf CDec(DR01(14) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 14, R01, 14).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 14, R01, DR01("AMT3"), "", False)
@@ -279,7 +279,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(15)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 15, R01, 15).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 15, R01, "+" + DR01("RATE2"), "", False)
+                            Call M_SPREAD.setData(vS1, 15, R01, "+" & DR01("RATE2"), "", False)
                         ElseIf CDec(DR01(15) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 15, R01, 15).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 15, R01, DR01("RATE2"), "", False)
@@ -297,7 +297,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(10)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("QTY3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("QTY3"), "", False)
                         ElseIf CDec(DR01(10) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("QTY3"), "", False)
@@ -308,7 +308,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(11)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE1"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE1"), "", False)
                         ElseIf CDec(DR01(11) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE1"), "", False)
@@ -321,7 +321,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
                         Call M_SPREAD.setData(vS1, 13, R01, IIf(DR01("AMT2") = 0, "", DR01("AMT2")), "", False)
                         If CDec(DR01(14)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 14, R01, 14).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 14, R01, "+" + DR01("AMT3"), "", False)
+                            Call M_SPREAD.setData(vS1, 14, R01, "+" & DR01("AMT3"), "", False)
                         ElseIf CDec(DR01(14) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 14, R01, 14).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 14, R01, DR01("AMT3"), "", False)
@@ -332,7 +332,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(15)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 15, R01, 15).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 15, R01, "+" + DR01("RATE2"), "", False)
+                            Call M_SPREAD.setData(vS1, 15, R01, "+" & DR01("RATE2"), "", False)
                         ElseIf CDec(DR01(15) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 15, R01, 15).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 15, R01, DR01("RATE2"), "", False)
@@ -352,7 +352,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(10)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("QTY3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("QTY3"), "", False)
                         ElseIf CDec(DR01(10) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("QTY3"), "", False)
@@ -363,7 +363,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(11)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE1"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE1"), "", False)
                         ElseIf CDec(DR01(11) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE1"), "", False)
@@ -376,7 +376,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
                         Call M_SPREAD.setData(vS1, 9, R01, IIf(DR01("QTY2") = 0, "", DR01("QTY2")), "", False)
                         If CDec(DR01(10)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("QTY3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("QTY3"), "", False)
                         ElseIf CDec(DR01(10) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("QTY3"), "", False)
@@ -387,7 +387,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(11)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE1"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE1"), "", False)
                         ElseIf CDec(DR01(11) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE1"), "", False)
@@ -409,7 +409,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(14)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("AMT3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("AMT3"), "", False)
                         ElseIf CDec(DR01(14) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("AMT3"), "", False)
@@ -420,7 +420,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(15)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE2"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE2"), "", False)
                         ElseIf CDec(DR01(15) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE2"), "", False)
@@ -433,7 +433,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
                         Call M_SPREAD.setData(vS1, 9, R01, IIf(DR01("AMT2") = 0, "", DR01("AMT2")), "", False)
                         If CDec(DR01(14)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 10, R01, "+" + DR01("AMT3"), "", False)
+                            Call M_SPREAD.setData(vS1, 10, R01, "+" & DR01("AMT3"), "", False)
                         ElseIf CDec(DR01(14) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 10, R01, 10).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 10, R01, DR01("AMT3"), "", False)
@@ -444,7 +444,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
                         If CDec(DR01(15)) > 0 Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Blue
-                            Call M_SPREAD.setData(vS1, 11, R01, "+" + DR01("RATE2"), "", False)
+                            Call M_SPREAD.setData(vS1, 11, R01, "+" & DR01("RATE2"), "", False)
                         ElseIf CDec(DR01(15) < 0) Then
                             vS1.Sheets(vS1.ActiveSheetIndex).Cells(R01, 11, R01, 11).ForeColor = Color.Red
                             Call M_SPREAD.setData(vS1, 11, R01, DR01("RATE2"), "", False)
