@@ -99,6 +99,7 @@ Public Class H_CUSTOMER
                 ' re-runs the search with Head_No 1 (by code) for column 0 and 2 (by name) otherwise.
                 If e.Row <> -1 Then
                     btnBR1.PerformClick()
+                    Exit Sub
                 End If
                 If e.Column = 0 Then
                     W1_Head = 1

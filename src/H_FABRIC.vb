@@ -85,6 +85,7 @@ Public Class H_FABRIC
 
                 If e.Row <> -1 Then
                     btnBR1.PerformClick()
+                    Exit Sub
                 End If
 
                 ' A header double-click on column 0 (code) picks sort value 1, and any other column
