@@ -5,7 +5,7 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class CheckSelect
     Private m_Data As String = ""
-    Private m_ButtonTitle As String, m_ButtonEnabled As Boolean = False
+    Private m_ButtonTitle As String = "Title", m_ButtonEnabled As Boolean = False
     Private m_AllChecked As Boolean = False
 
     Public Sub New()

@@ -47,7 +47,7 @@ Public Class DateSelect
             Me.btnTitle.Text = value
         End Set
     End Property
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
 
     <System.ComponentModel.Description("검색버튼의 [사용여부]를 지정합니다."), _
     System.ComponentModel.DefaultValue(True)> Public Property ButtonEnabled() As Boolean

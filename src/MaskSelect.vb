@@ -20,7 +20,7 @@ Public Class MaskSelect
 
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
 
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
     Private m_ButtonEnabled As Boolean = False
 
     Private m_MaskedTextBoxEnabled As Boolean = True

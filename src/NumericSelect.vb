@@ -12,7 +12,7 @@ Public Class NumericSelect
     Private m_Clicked As Boolean = False
 
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
     Private m_ButtonEnabled As Boolean = False
     Private m_NumberEnabled As Boolean = True
     Private m_NumberReadOnly As Boolean = False

@@ -3,7 +3,7 @@ Public Class RadioSelect
     Private m_Value As Integer
     Private m_SendTab As Boolean = True
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
     Private m_ButtonEnabled As Boolean = True
 
     Public Sub New()

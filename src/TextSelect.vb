@@ -17,7 +17,7 @@ Public Class TextSelect
 
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
 
-    Private m_ButtonTitle As String
+    Private m_ButtonTitle As String = "Title"
     Private m_ButtonEnabled As Boolean = False
 
     Private m_TextBoxEnabled As Boolean = True
