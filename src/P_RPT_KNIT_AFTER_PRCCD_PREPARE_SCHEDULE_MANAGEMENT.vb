@@ -380,6 +380,9 @@ Public Class P_RPT_KNIT_AFTER_PRCCD_PREPARE_SCHEDULE_MANAGEMENT
 
             Return True
         Catch ex As Exception
+            Me.ProgressBar1.Visible = False
+            Me.PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
 
             Return False

@@ -320,6 +320,9 @@ Public Class P_RPT_KNIT_EQUIMENT_STOP_REASON
             Return True
 
         Catch ex As Exception
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
             Return False
         End Try

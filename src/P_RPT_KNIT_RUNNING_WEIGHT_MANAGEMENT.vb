@@ -496,6 +496,9 @@ Public Class P_RPT_KNIT_RUNNING_WEIGHT_MANAGEMENT
 
         Catch ex As Exception
 
+            ProgressBar1.Visible = False
+            PanelP11.Visible = False
+            vS1.ResumeLayout(True)
             MsgLogBox(ex)
             Return False
         End Try
