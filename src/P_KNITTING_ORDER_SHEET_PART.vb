@@ -828,6 +828,7 @@ Public Class P_KNITTING_ORDER_SHEET_PART
             End With
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
         End Try
     End Sub
 End Class

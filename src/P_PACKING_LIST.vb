@@ -654,6 +654,7 @@ Public Class P_PACKING_LIST : Inherits Peace.B_PFP1
 
 
         Catch ex As Exception
+            Call M_CTR.MsgLogBox(ex)
 
 
         End Try

@@ -955,7 +955,7 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
                 .Margin.Right = 13
                 .Margin.Left = 18
                 ' Image.FromFile throws if logo.jpg is missing from the startup folder. The catch
-                ' below has no message, so the sheet's PrintInfo is then left unchanged.
+                ' below shows the message, and the sheet's PrintInfo is then left unchanged.
                 .Images = New Image() {Image.FromFile(IO.Path.Combine(Application.StartupPath, "logo.jpg"))}
                 ' This later assignment overrides the False set above, so the print dialog is
                 ' shown.
@@ -963,6 +963,7 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
             End With
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
     End Sub

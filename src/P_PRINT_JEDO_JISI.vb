@@ -654,6 +654,7 @@ Public Class P_PRINT_JEDO_JISI
             ' settings in place.
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
     End Sub

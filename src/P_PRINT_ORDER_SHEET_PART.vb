@@ -1529,10 +1529,11 @@ Public Class P_PRINT_ORDER_SHEET_PART
 
             End With
 
-            ' Any error above is swallowed, and PrintSheet then runs with the sheet's earlier
+            ' Any error above is shown, and PrintSheet then runs with the sheet's earlier
             ' PrintInfo.
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

@@ -455,6 +455,7 @@ Public Class P_REPORT
             ' it.
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
     End Sub

@@ -617,6 +617,7 @@ Public Class P_RPT_KNIT_AFTER_PRCCD_PREPARE_SCHEDULE_MANAGEMENT
 
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
     End Sub

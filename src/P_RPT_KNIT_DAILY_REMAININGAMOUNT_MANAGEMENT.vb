@@ -610,6 +610,7 @@ Public Class P_RPT_KNIT_DAILY_REMAININGAMOUNT_MANAGEMENT
 
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

@@ -1106,6 +1106,7 @@ Public Class P_RPT_KNIT_EQUIMENT_RUNNING_PRODUCTION
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

@@ -536,6 +536,7 @@ Public Class P_RPT_KNIT_EQUIMENT_STOP_REASON
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
         End Try
 
     End Sub

@@ -705,6 +705,7 @@ Public Class P_RPT_KNIT_RUNNING_GOAL
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
         End Try
 
     End Sub

@@ -739,6 +739,7 @@ Public Class P_RPT_KNIT_RUNNING_PRODUCTION_FALL_SHORT_REASON
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

@@ -738,6 +738,7 @@ Public Class P_RPT_KNIT_RUNNING_RANK_MANAGEMENT
 
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
         Catch ex As Exception
+            Call MsgLogBox(ex)
 
         End Try
     End Sub

@@ -735,6 +735,7 @@ Public Class P_RPT_KNIT_RUNNING_WEIGHT_MANAGEMENT
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

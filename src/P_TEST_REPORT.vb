@@ -746,6 +746,7 @@ Public Class P_TEST_REPORT
 
 
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
 

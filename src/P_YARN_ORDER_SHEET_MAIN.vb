@@ -860,7 +860,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
         End Try
     End Sub
     ''' <summary>
-    ''' Exits without touching PrintInfo when SEARCH_REPORT fails. Any exception is swallowed, so
+    ''' Exits without touching PrintInfo when SEARCH_REPORT fails. Any exception is shown, and
     ''' PrintSheet then uses whatever PrintInfo the sheet already has.
     ''' </summary>
     Private Sub form_print_setting_VS1()
@@ -935,6 +935,7 @@ Public Class P_YARN_ORDER_SHEET_MAIN
             vS1.Sheets(vS1.ActiveSheetIndex).PrintInfo = pi
 
         Catch ex As Exception
+            MsgLogBox(ex)
 
         End Try
     End Sub
