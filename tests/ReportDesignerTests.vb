@@ -40,6 +40,10 @@ Public Class ReportDesignerTests
         Dim F = DirectCast(Open("P_REPORT"), P_REPORT)
         Try
             Dim Grid = DirectCast(F.Controls.Find("vS1", True)(0), FpSpread)
+            ' 저장 | 미리보기 | 삭제, in their designed places.
+            Dim Lefts As Integer() = Nothing
+            OnUi(Sub() Lefts = {F.objREPORTSAVE.Left, F.objPRINT.Left, F.objREPORTDELETE.Left})
+            Assert.Equal(Lefts.OrderBy(Function(x) x), Lefts)
             OnUi(Sub()
                      F.ofdExcel.FileName = Xls
                      F.objIMPORTEXCEL.PerformClick()
