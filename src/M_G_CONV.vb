@@ -29,10 +29,8 @@ Module M_G_CONV
     '****************************************************
     Public Function DATE2STR2(ByVal Value As Date) As String
         If IsNothing(Value) = False Then
-            Dim s As String = Trim(Value.ToShortDateString())
-
             ' The Date is formatted as yyyy/MM/dd independently of the current culture.
-            s = Value.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture)
+            Dim s As String = Value.ToString("yyyy/MM/dd", System.Globalization.CultureInfo.InvariantCulture)
             If s = "0001/01/01" Then
                 Return ""
             Else
