@@ -259,12 +259,12 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
                 setData(vS1, 11, i, ROW("MIX_PERSON"), "", False)
                 setData(vS1, 13, i, ROW("PROD_PERSON"), "", False)
 
-                setData(vS1, 0, i + 2, ROW("FNAME"), "", False)
-                setData(vS1, 5, i + 2, ROW("DESIGN_NO"), "", False)
-                setData(vS1, 8, i + 2, ROW("NUMBER"), "", False)
-                setData(vS1, 9, i + 2, ROW("PRINT_TECH"), "", False)
-                setData(vS1, 11, i + 2, ROW("GROUND"), "", False)
-                setData(vS1, 13, i + 2, ROW("YD"), "", False)
+                setData(vS1, 0, ADD_ROW2 + (i - pROW), ROW("FNAME"), "", False)
+                setData(vS1, 5, ADD_ROW2 + (i - pROW), ROW("DESIGN_NO"), "", False)
+                setData(vS1, 8, ADD_ROW2 + (i - pROW), ROW("NUMBER"), "", False)
+                setData(vS1, 9, ADD_ROW2 + (i - pROW), ROW("PRINT_TECH"), "", False)
+                setData(vS1, 11, ADD_ROW2 + (i - pROW), ROW("GROUND"), "", False)
+                setData(vS1, 13, ADD_ROW2 + (i - pROW), ROW("YD"), "", False)
                 ' Pub.POS "2" skips the picture step entirely.
                 If Pub.POS <> "2" Then
 
@@ -910,7 +910,7 @@ Public Class P_PRINT_BULK_MIX_COLOR_DATA_BON_NEW
             With pi
                 .ZoomFactor = 1.0F
                 .FirstPageNumber = 1
-                .PrintType = Printing.Duplex.Simplex
+                .PrintType = PrintType.All
                 .PageOrder = PrintPageOrder.OverThenDown
                 .BestFitCols = False
                 .BestFitRows = False
