@@ -944,9 +944,9 @@ Public Class P_PRINT_ORDER_SHEET_PART
             vS1.Sheets(vS1.ActiveSheetIndex).SetColumnMerge(2, FarPoint.Win.Spread.Model.MergePolicy.Restricted)
             vS1.Sheets(vS1.ActiveSheetIndex).SetColumnMerge(3, FarPoint.Win.Spread.Model.MergePolicy.Restricted)
             ' Removes the rows added by the previous run, keeping only the template row at
-            ' STARTROW. DROWS is set back to 0 whenever a template is reopened, since a fresh
-            ' template has none of those rows.
-            If DROWS(0) <> 0 AndAlso DROWS(0) <> 0 Then vS1.Sheets(0).RemoveRows(STARTROW + 1, DROWS(0) - 1)
+            ' STARTROW. DROWS is set back to 0 once they are removed, and whenever a template is
+            ' reopened, since a fresh template has none of those rows.
+            If DROWS(0) <> 0 AndAlso DROWS(0) <> 0 Then vS1.Sheets(0).RemoveRows(STARTROW + 1, DROWS(0) - 1) : DROWS(0) = 0
 
             vS1.ActiveSheet.ClearRange(STARTROW, 0, 1, vS1.ActiveSheet.ColumnCount, True)
             vS1.ActiveSheet.ClearRange(STARTROW + 11, 0, 4, vS1.ActiveSheet.ColumnCount, True)
@@ -1228,8 +1228,8 @@ Public Class P_PRINT_ORDER_SHEET_PART
             vS1.Sheets(vS1.ActiveSheetIndex).SetColumnMerge(2, FarPoint.Win.Spread.Model.MergePolicy.Restricted)
             vS1.Sheets(vS1.ActiveSheetIndex).SetColumnMerge(3, FarPoint.Win.Spread.Model.MergePolicy.Restricted)
             ' Removes the rows from the previous shipment run, keeping the template row at
-            ' STARTROW.
-            If DROWS(1) <> 0 AndAlso DROWS(1) <> 0 Then vS1.Sheets(0).RemoveRows(STARTROW + 1, DROWS(1) - 1)
+            ' STARTROW, and sets their count back to 0.
+            If DROWS(1) <> 0 AndAlso DROWS(1) <> 0 Then vS1.Sheets(0).RemoveRows(STARTROW + 1, DROWS(1) - 1) : DROWS(1) = 0
             vS1.ActiveSheet.ClearRange(STARTROW + 11, 0, 4, vS1.ActiveSheet.ColumnCount, True)
             vS1.ActiveSheet.ClearRange(STARTROW, 0, 1, vS1.ActiveSheet.ColumnCount, True)
             If DS01.Tables(0).Rows.Count = 0 Then

@@ -55,6 +55,20 @@ Public Class OrderSheetTests
 
         Dim F = Open("P_PRINT_ORDER_SHEET_PART", "T9001^3")
         Dim Pick = Sub(Item As String) OnUi(Sub() DirectCast(F.Controls.Find("cboRGCD", True)(0), ComboSelect).cboText.SelectedItem = Item)
+        Dim RowCount = Function()
+                           Dim N = 0
+                           OnUi(Sub() N = DirectCast(F.Controls.Find("vS1", True)(0), FarPoint.Win.Spread.FpSpread).ActiveSheet.RowCount)
+                           Return N
+                       End Function
+        ' 검색 once with the lines moved to another file (none found), then again with them back: the sheet keeps its rows.
+        Dim SearchAfterAnEmptySearch = Sub()
+                                           Dim Rows = RowCount()
+                                           Exec("UPDATE PFK5112 SET K5112_FILENO = 'T91' WHERE K5112_FILENO = 'T9001'")
+                                           OnUi(Sub() DirectCast(F, P_PRINT_ORDER_SHEET_PART).btnSearch.PerformClick())
+                                           Exec("UPDATE PFK5112 SET K5112_FILENO = 'T9001' WHERE K5112_FILENO = 'T91'")
+                                           OnUi(Sub() DirectCast(F, P_PRINT_ORDER_SHEET_PART).btnSearch.PerformClick())
+                                           Assert.Equal(Rows, RowCount())
+                                       End Sub
         Try
             Pick("[T91] 나염")
             Assert.Empty(Messages)
@@ -68,6 +82,9 @@ Public Class OrderSheetTests
             OnUi(Sub() Assert.Equal(New Size(31, 17), DirectCast(DirectCast(F.Controls.Find("vS1", True)(0), FarPoint.Win.Spread.FpSpread).ActiveSheet.Cells(15, 12).Value, Image).Size))
             Assert.StartsWith("비  고", Text(F, 32, 0))
             Assert.Contains("색상 주의", Text(F, 32, 0))
+            SearchAfterAnEmptySearch()
+            Assert.Equal({"소계", "소계", "합계"}, {Text(F, 22, 1), Text(F, 30, 1), Text(F, 31, 0)})
+            Assert.StartsWith("비  고", Text(F, 32, 0))
 
             Pick("[999] SHIPMENT")
             Assert.Equal({"SHIPMENT ORDER SHEET", "겉감"}, {Text(F, 0, 4), Text(F, 9, 2)})
@@ -76,6 +93,8 @@ Public Class OrderSheetTests
             Assert.Equal({"BLACK", "", "RED", "BLUE", "GREEN", "", ""}, Texts(F, 3, 13, 7))
             Assert.Equal({"27.00", "27.00", "325.00", "162.50", "135.00", "622.50", "649.50"}, Texts(F, 7, 13, 7))
             Assert.Equal({"2030/12/15", "급함 / 그룹 비고"}, {Text(F, 15, 8), Text(F, 15, 11)})
+            SearchAfterAnEmptySearch()
+            Assert.Equal({"기모", "기모", "나염", "나염", "나염", "나염", "합계"}, Texts(F, 0, 13, 7))
         Finally
             Close(F)
         End Try
