@@ -102,13 +102,18 @@ Public Class P_REPORT
         ' Templates live in the startup folder as <name>.xml. Reopening builds the same path from
         ' the listed name.
         Dim path = Application.StartupPath & "\" & Trim(objREPORTNAME.Data)
-        ' The check runs before any file or row is written.
+        ' The checks run before any file or row is written.
         If Trim(objREPORTNAME.Data) = "" Then
             MsgBox("FILE 명이 등록 되지 않았습니다. ")
             Exit Sub
         End If
+        If Not IsNumeric(objMARGINTOP.Data) OrElse Not IsNumeric(objMARGINBOTTON.Data) OrElse Not IsNumeric(objREPEATROWEND.Data) Then
+            MsgBox("여백과 반복행은 숫자로 입력해야 합니다. ")
+            Exit Sub
+        End If
         path = path & ".xml"
-        SaveSpreadFile(path)
+        ' A template that could not be written leaves the table row as it was.
+        If SaveSpreadFile(path) = False Then Exit Sub
         ' Deleting first makes the name act as the key, so a repeat save replaces the row instead
         ' of adding one.
         SQL = " DELETE FROM T_REPORT "
@@ -118,8 +123,7 @@ Public Class P_REPORT
         cmd.ExecuteNonQuery()
 
         W_REPORT.REPORT_NAME = Trim(objREPORTNAME.Data)
-        ' CDbl throws on empty or non-numeric text. By that point the file is written and the old
-        ' row is gone.
+        ' The three values were checked as numbers before the file was written.
         W_REPORT.MARGIN_TOP = CDbl(Trim(objMARGINTOP.Data))
         W_REPORT.MARGIN_BOTTON = CDbl(Trim(objMARGINBOTTON.Data))
         W_REPORT.REPEATROWEND = CDbl(Trim(objREPEATROWEND.Data))
@@ -325,16 +329,20 @@ Public Class P_REPORT
 
     End Sub
 
-    Public Sub SaveSpreadFile(ByVal filename As String)
+    Public Function SaveSpreadFile(ByVal filename As String) As Boolean
 
         Dim strSpreadFileName As String = filename
         Try
             ' False saves the formatting as well as the data, which reopening a template needs.
-            ' Failures are swallowed, so the table row is still written.
+            ' A failure is shown and returns False, so the table row is not replaced.
             Dim bResult As Boolean = vS1.Save(strSpreadFileName, False)
+            Return bResult
         Catch ex As Exception
+            Dim strMsg As String = ex.Message
+            Call MsgBoxEx(strMsg, MsgBoxStyle.ApplicationModal, vbNullString, Nothing, Nothing, "", "", "").ToString()
+            Return False
         End Try
-    End Sub
+    End Function
 #End Region
 
 #Region "DATA_SEARCH01"

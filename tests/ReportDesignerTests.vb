@@ -86,6 +86,15 @@ Public Class ReportDesignerTests
             Dim Row = Query("SELECT MARGIN_TOP, MARGIN_BOTTON, REPEATROWEND, ORIENTATION, CENTERING, SELECTION FROM T_REPORT WHERE REPORT_NAME = @P0", Name)
             Assert.Equal(1, Row.Rows.Count)
             Assert.Equal({75.0, 35, -1, 2, 3, 3}, Row.Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
+            Dim MarginTop = Function() CDbl(Query("SELECT MARGIN_TOP FROM T_REPORT WHERE REPORT_NAME = @P0", Name).Rows(0)(0))
+
+            ' A margin that is no number is refused before anything is written: the saved row stays.
+            OnUi(Sub()
+                     F.objMARGINTOP.Data = "7O"
+                     F.objREPORTSAVE.PerformClick()
+                     F.objMARGINTOP.Data = "75"
+                 End Sub)
+            Assert.Equal(75.0, MarginTop())
 
             ' Reopen from the list: the template's cells and the stored settings come back.
             OnUi(Sub()
@@ -100,9 +109,21 @@ Public Class ReportDesignerTests
                          CStr(F.objORIENTATION.cboText.SelectedIndex), CStr(F.objCENTERING.cboText.SelectedIndex),
                          CStr(F.objSELECTION.cboText.SelectedIndex), Grid.ActiveSheet.Cells(0, 0).Text, Grid.ActiveSheet.Cells(2, 1).Text,
                          Grid.ActiveSheet.Cells(3, 1).Text, Grid.ActiveSheet.Cells(2, 1).Font.Style.ToString}))
+
+            ' A template that can't be written (a folder holds its name) is reported, and its row stays as it was.
+            IO.File.Delete(Xml)
+            IO.Directory.CreateDirectory(Xml)
+            Messages.Clear()
+            OnUi(Sub()
+                     F.objMARGINTOP.Data = "60"
+                     F.objREPORTSAVE.PerformClick()
+                 End Sub)
+            Assert.NotEmpty(Messages)
+            Assert.Equal(75.0, MarginTop())
         Finally
             Close(F)
             Exec("DELETE FROM T_REPORT WHERE REPORT_NAME = @P0", Name)
+            If IO.Directory.Exists(Xml) Then IO.Directory.Delete(Xml)
             IO.File.Delete(Xml)
         End Try
     End Sub
