@@ -18,6 +18,13 @@ Module T_ORDER_C_WEEK_TOT
         Dim TKG As Double
         Dim KCODE As String
         Dim IN_DATE As String
+        Dim WEEK As String
+        Dim SUB_COM As String
+        Dim OUT_COM As String
+        Dim SDATE As String
+        Dim EDATE As String
+        Dim OWGT As Double
+        Dim GPYD As String
     End Structure
 
     Public D_ORDER_C_WEEK_TOT As T_ORDER_C_WEEK_TOT_AREA
@@ -135,7 +142,14 @@ Module T_ORDER_C_WEEK_TOT
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.WS_SERL) & "', "
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.NAME_NO) & "', "
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.JDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.WEEK) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.SUB_COM) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.OUT_COM) & "', "
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.PRCCD) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.SDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.EDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.OWGT) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.GPYD) & "', "
             SqlStr += "  '" & Pub.SAN & "', "
             SqlStr += "   GETDATE()  "
             SqlStr += " ) "
@@ -394,9 +408,9 @@ Module T_ORDER_C_WEEK_TOT
     '              Condition -> Condition Clause
     ' Returns    : 값 
     '**********************************************************************************
-    Public Function SUM_ORDER_C_WEEK_TOT(ByVal Field As String, Optional ByVal Condition As String = "") As Integer
+    Public Function SUM_ORDER_C_WEEK_TOT(ByVal Field As String, Optional ByVal Condition As String = "") As Double
         Dim SqlStr As String
-        Dim sumValue As Integer
+        Dim sumValue As Double
 
         Try
             SqlStr = " SELECT ISNULL(SUM(" & Field & "), '0') FROM T_ORDER_C_WEEK_TOT " & Condition
@@ -405,7 +419,7 @@ Module T_ORDER_C_WEEK_TOT
 
             If IsDBNull(cmd.ExecuteScalar()) Then Return 0
 
-            sumValue = CType(cmd.ExecuteScalar(), Integer)
+            sumValue = CType(cmd.ExecuteScalar(), Double)
             Return sumValue
         Catch ex As Exception
             MsgBox(ex.Message, 0, "SUM_ORDER_C_WEEK_TOT")
@@ -519,6 +533,13 @@ Module T_ORDER_C_WEEK_TOT
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.WS_SERL) & "', "
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.NAME_NO) & "', "
             SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.JDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.WEEK) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.SUB_COM) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.OUT_COM) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.SDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.EDATE) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.OWGT) & "', "
+            SqlStr += "  '" & SqlText(zORDER_C_WEEK_TOT.GPYD) & "', "
             SqlStr += "  '" & Pub.SAN & "', "
             SqlStr += "   GETDATE()  "
             SqlStr += " ) "
