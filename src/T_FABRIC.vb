@@ -774,7 +774,7 @@ Module T_FABRIC
         End Try
     End Function
 
-    Public Function SUM_FABRIC(ByVal Field As String, Optional ByVal Condition As String = "") As Integer
+    Public Function SUM_FABRIC(ByVal Field As String, Optional ByVal Condition As String = "") As Double
 
         Try
             Dim cmd As SqlCommand

@@ -396,7 +396,7 @@ Module T_ORDER_C_WEEK
         End Try
     End Function
 
-    Public Function SUM_ORDER_C_WEEK(ByVal Field As String, Optional ByVal Condition As String = "") As Integer
+    Public Function SUM_ORDER_C_WEEK(ByVal Field As String, Optional ByVal Condition As String = "") As Double
         Try
             Dim SQL01 As String
             Dim cmd01 As SqlClient.SqlCommand

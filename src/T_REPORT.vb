@@ -321,7 +321,7 @@ Module T_REPORT
     '----------------------------------------------------------
     ' SUM ( Field )
     '----------------------------------------------------------
-    Public Function SUM_REPORT(ByVal Field As String, Optional ByVal Condition As String = "") As Integer
+    Public Function SUM_REPORT(ByVal Field As String, Optional ByVal Condition As String = "") As Double
         Try
             Dim SQL As String
             SQL = " SELECT ISNULL(SUM(" & Field & "), '0') FROM T_REPORT " & Condition
@@ -330,7 +330,7 @@ Module T_REPORT
                 SUM_REPORT = 0
                 Exit Function
             End If
-            SUM_REPORT = CType(cmd.ExecuteScalar, Integer)
+            SUM_REPORT = CType(cmd.ExecuteScalar, Double)
         Catch ex As Exception
             MsgBox(ex.Message, , "SUM_REPORT")
             SUM_REPORT = 0

@@ -70,6 +70,7 @@ Public Class SqlServerTests
         CLEAR_REPORT()
         Assert.True(SEARCH_REPORT(Key))
         Assert.Equal("TEST_SQLSERVER", D_REPORT.REPORT_NAME)
+        Assert.Equal(20.5, SUM_REPORT("MARGIN_TOP + MARGIN_BOTTON", " WHERE REPORT_NAME = 'TEST_SQLSERVER' "))
         Assert.Equal(1, DELETE_REPORT(D_REPORT))
         Assert.False(SEARCH_REPORT(Key))
         Assert.Equal("", D_REPORT.REPORT_NAME)
