@@ -228,9 +228,7 @@ Public Class P_PACKING_LIST : Inherits Peace.B_PFP1
                 M_SPREAD.setData(vS1, 7, 7, Mid(Data_Row1.Item("JEDO_FINISHDATE"), 1, 4) & "." & Mid(Data_Row1.Item("JEDO_FINISHDATE"), 5, 2) & "." & Mid(Data_Row1.Item("JEDO_FINISHDATE"), 7, 2), "", False)                            '원단출고요청일
                 M_SPREAD.setData(vS1, 7, 8, Mid(Data_Row1.Item("JEPAN_FINISHDATE"), 1, 4) & "." & Mid(Data_Row1.Item("JEPAN_FINISHDATE"), 5, 2) & "." & Mid(Data_Row1.Item("JEPAN_FINISHDATE"), 7, 2), "", False)
                 M_SPREAD.setData(vS1, 7, 9, Data_Row1.Item("SAMPLE_FINISHDATE"), "", False)                                          '샘플요청일자
-                ' Only the first three characters of k5711_SP_YD are kept, so "1200" prints as 120
-                ' followed by YDS.
-                M_SPREAD.setData(vS1, 7, 10, Mid(Data_Row1.Item("k5711_SP_YD"), 1, 3) & "  YDS" & "                        " & Data_Row1.Item("k5711_SP_CUT") & "   CUT", "", False)                                               'SAMPLE CUT
+                M_SPREAD.setData(vS1, 7, 10, Data_Row1.Item("k5711_SP_YD") & "  YDS" & "                        " & Data_Row1.Item("k5711_SP_CUT") & "   CUT", "", False)                                               'SAMPLE CUT
                 M_SPREAD.setData(vS1, 7, 11, Data_Row1.Item("K5711_REPEAT"), "", False)                                              '리피트
 
                 M_SPREAD.setData(vS1, 10, 6, Data_Row1.Item("K5711_ORIGINAL_SIZE"), "", False)                                       '사이즈

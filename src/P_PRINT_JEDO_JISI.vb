@@ -251,9 +251,8 @@ Public Class P_PRINT_JEDO_JISI
                 M_SPREAD.setData(vS1, 7, 7, Mid(DR01("JEDO_FINISHDATE"), 1, 4) & "." & Mid(DR01("JEDO_FINISHDATE"), 5, 2) & "." & Mid(DR01("JEDO_FINISHDATE"), 7, 2), "", False)
                 M_SPREAD.setData(vS1, 7, 8, Mid(DR01("JEPAN_FINISHDATE"), 1, 4) & "." & Mid(DR01("JEPAN_FINISHDATE"), 5, 2) & "." & Mid(DR01("JEPAN_FINISHDATE"), 7, 2), "", False)
                 M_SPREAD.setData(vS1, 7, 9, DR01("SAMPLE_FINISHDATE"), "", False)
-                ' Only the first three characters of the yard value are shown, so 1200 would print
-                ' as 120. The run of spaces places the cut count in the same merged cell.
-                M_SPREAD.setData(vS1, 7, 10, Mid(DR01("k5711_SP_YD"), 1, 3) & "  YDS" & "                        " & DR01("k5711_SP_CUT") & "   CUT", "", False)
+                ' The run of spaces places the cut count in the same merged cell as the yards.
+                M_SPREAD.setData(vS1, 7, 10, DR01("k5711_SP_YD") & "  YDS" & "                        " & DR01("k5711_SP_CUT") & "   CUT", "", False)
                 M_SPREAD.setData(vS1, 7, 11, DR01("K5711_REPEAT"), "", False)
 
                 M_SPREAD.setData(vS1, 10, 6, DR01("K5711_ORIGINAL_SIZE"), "", False)

@@ -57,7 +57,7 @@ Public Class PrintScreensTests
         Assert.Equal("면", Text(F, 5, 2))
         Assert.Equal("BUYER-T", Text(F, 7, 2))
         Assert.Equal("2030.12.05", Text(F, 7, 7))
-        Assert.Equal("120  YDS                        5   CUT", Text(F, 10, 7))
+        Assert.Equal("1200  YDS                        5   CUT", Text(F, 10, 7))
         Assert.Equal("* 특이사항" & vbCrLf & vbCrLf & "견본 참조", Text(F, 27, 6))
         Assert.Equal("나염", Text(F, 33, 3))
         Assert.Equal({"RED", "BLUE", "GREEN", ""}, Texts(F, 1, 13, 4))
