@@ -86,10 +86,7 @@ Public Class B_HELP3
     End Sub
 
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        ' The button searches only in multi mode, so F4 and Enter do nothing in single mode.
-        If MultiSelect Then
-            If DATA_SEARCH01(proHEAD) = False Then objSearch.Focus()
-        End If
+        If DATA_SEARCH01(proHEAD) = False Then objSearch.Focus()
     End Sub
 
     Private Sub vS_CellDoubleClick(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles vS1.CellDoubleClick, vS2.CellDoubleClick

@@ -85,6 +85,32 @@ Public Class LookupTests
         End Try
     End Sub
 
+    ''' <summary>A lookup on the base B_HELP3 in single-select mode, counting its searches.</summary>
+    Private Class SingleSelectLookup
+        Inherits B_HELP3
+        Public Searches As Integer
+
+        Public Overrides Function DATA_SEARCH01(ByVal Head_No As Integer) As Boolean
+            Searches += 1
+            Return True
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub SingleSelectLookupSearchesOnTheSearchButton()
+        Dim F As SingleSelectLookup = Nothing
+        OnUi(Sub()
+                 F = New SingleSelectLookup
+                 F.Show()
+                 F.btnSearch.PerformClick()
+             End Sub)
+        Try
+            Assert.Equal(1, F.Searches)
+        Finally
+            Close(F)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub StyleLookupNarrowsByLetterAndReturnsTheStyleNumber()
         Exec("DELETE FROM MK_JSTYLE WHERE STYLE_NO IN ('CLK-1', 'CLK-2', 'DLK-3')")
