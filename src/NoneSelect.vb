@@ -8,7 +8,7 @@ Public Class NoneSelect
 
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
     Private m_ButtonTitle As String = "Title"
-    Private m_ButtonEnabled As Boolean = True
+    Private m_ButtonEnabled As Boolean = False
     Private m_SendTab As Boolean = True
 
     Public Sub New()
@@ -54,7 +54,7 @@ Public Class NoneSelect
     End Property
 
     <Description("검색버튼의 [사용여부]를 지정합니다.")> _
-    <DefaultValue(True)> _
+    <DefaultValue(False)> _
     Public Property ButtonEnabled() As Boolean
         Get
             Return m_ButtonEnabled

@@ -4,7 +4,7 @@ Public Class RadioSelect
     Private m_SendTab As Boolean = True
     Private m_CellBorderStyle As TableLayoutPanelCellBorderStyle = TableLayoutPanelCellBorderStyle.Single
     Private m_ButtonTitle As String = "Title"
-    Private m_ButtonEnabled As Boolean = True
+    Private m_ButtonEnabled As Boolean = False
 
     Public Sub New()
         ' 이 호출은 디자이너에 필요합니다.
@@ -49,7 +49,7 @@ Public Class RadioSelect
     End Property
 
     <System.ComponentModel.Description("검색버튼의 [사용여부]를 지정합니다.")> _
-            <System.ComponentModel.DefaultValue(True)> _
+            <System.ComponentModel.DefaultValue(False)> _
         Public Property ButtonEnabled() As Boolean
         Get
             Return m_ButtonEnabled
